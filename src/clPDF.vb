@@ -89,8 +89,8 @@ Public Class clPDF
             Dim pdfPageWidth As Int32
             Dim pdfPageHeight As Int32
 
-            Dim iLnSlim As System.Drawing.Pen
-            Dim iLnBold As System.Drawing.Pen
+            Dim iLnSlim As XPen
+            Dim iLnBold As XPen
 
             Dim iTextWidth As Int32
             Dim Patient As clPatient
@@ -148,8 +148,8 @@ Public Class clPDF
                 iFontBodyRSm = New XFont("Verdana", 10, XFontStyle.Regular)
                 iFontSm = New XFont("Verdana", 7, XFontStyle.Regular)
 
-                iLnSlim = New System.Drawing.Pen(Brushes.Black, 1)
-                iLnBold = New System.Drawing.Pen(Brushes.Black, 2)
+                iLnSlim = New XPen(XColors.Black, 1)
+                iLnBold = New XPen(XColors.Black, 2)
 
                 ' Every field below reads from Test, so each patient needs a test object. A
                 ' Nothing here ends the whole report with an exception before anything is saved.

@@ -438,6 +438,17 @@ Public Class clPosition
 		Next
 	End Sub
 	''' <summary>
+	''' Like the method above, and also sets the slot's marker frame around the ball of this radius
+	''' and vMarkerSF, the area that encloses frame and ball.
+	''' </summary>
+	Public Sub setKugelPositionKoordinaten(ByVal Stab As Integer, ByVal Hoehe As Integer, ByVal PosX As Integer, ByVal PosY As Integer, ByVal Radius As Integer)
+		setKugelPositionKoordinaten(Stab, Hoehe, PosX, PosY)
+		If Stab >= 1 And Hoehe >= 1 And Hoehe <= Stab And Stab <= 3 Then
+			vPosition(Stab - 1, Hoehe - 1).vMarker = New Rectangle(PosX - Radius - 1, PosY - Radius - 1, Radius * 2 + 1, Radius * 2 + 1)
+			vPosition(Stab - 1, Hoehe - 1).vMarkerSF = New Rectangle(PosX - Radius - 1, PosY - Radius - 1, Radius * 2 + 2, Radius * 2 + 2)
+		End If
+	End Sub
+	''' <summary>
 	''' 1-based like the method above. It sets data only; createKugeln must run afterwards to build
 	''' the ball objects.
 	''' </summary>

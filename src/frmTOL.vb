@@ -75,7 +75,7 @@ Partial Public Class frmTOL
         vAufgaben.loadAufgaben()
 
         ' erste Aufgabe bestimmen und anzeigen
-        If vAufgaben.count(vAufgabenSerie) > 0 Then
+        If vAufgaben.AnzahlAufgaben(vAufgabenSerie) > 0 Then
 
             vZielflaeche = New clSpielFlaeche(Me, 2, vZFleft, vZFtop, vZFheight, vZFwidth, StabFarbe, HinterGrundFarbeZielFlaeche)
 
@@ -96,6 +96,63 @@ Partial Public Class frmTOL
 
     End Sub
 
+    ''' <summary>
+    ''' Places the buttons beside the play board and makes the result labels lblA1 to lblA4 (captions)
+    ''' with lblE1 to lblE4 (values) beside the target board and the message labels lblM1 to lblM3
+    ''' under the play board. A second test on this form reuses the labels made by the first.
+    ''' </summary>
+    Private Sub frmInit()
+        If XResBer > XRes Then
+            XResBer = XRes
+        End If
+        If DeltaX < 0 Then DeltaX = 0
+
+        btnWeiter.Width = CInt(XResBer / 10.24)
+        btnWeiter.Height = CInt(YRes / 15.36)
+        btnAbbruch.Size = btnWeiter.Size
+        btnWeiter.Font = vFontSmall
+        btnAbbruch.Font = vFontSmall
+        objPosBtnWeiter = New Point(CInt(XResBer - 2.5 * btnWeiter.Width + DeltaX), vSFtop + vSFheight - 3 * btnWeiter.Height)
+        objPosBtnAbbruch = New Point(objPosBtnWeiter.X, vSFtop + vSFheight - btnWeiter.Height)
+        btnWeiter.Location = objPosBtnWeiter
+        btnAbbruch.Location = objPosBtnAbbruch
+        btnAbbruch.Text = "Abbruch"
+        btnWeiter.Enabled = False
+
+        If Me.Controls.Find("lblA1", True).Length = 0 Then
+            Dim vTexte() As String = {lblTextA1, lblTextA2, lblTextA3, lblTextA4}
+            Dim vLeft As Integer = CInt(vZFleft - textSizeSmall.Width - textSizeBigShort.Width - textSizeSmallShort.Width)
+            For i As Integer = 1 To 4
+                Dim vTop As Integer = CInt(vZFtop + (i - 1) * textSizeBig.Height * 1.5)
+                Dim lblA As New Label
+                lblA.Name = "lblA" & i.ToString
+                lblA.Text = vTexte(i - 1)
+                lblA.Font = vFontSmall
+                lblA.AutoSize = True
+                lblA.Location = New Point(vLeft, CInt(vTop + (textSizeBig.Height - textSizeSmall.Height) / 2))
+                Me.Controls.Add(lblA)
+
+                Dim lblE As New Label
+                lblE.Name = "lblE" & i.ToString
+                lblE.Font = vFontBig
+                lblE.AutoSize = True
+                lblE.Location = New Point(CInt(vLeft + textSizeSmall.Width), vTop)
+                Me.Controls.Add(lblE)
+            Next
+
+            For i As Integer = 1 To 3
+                Dim lblM As New Label
+                lblM.Name = "lblM" & i.ToString
+                lblM.Font = vFontBig
+                lblM.TextAlign = ContentAlignment.MiddleCenter
+                lblM.Size = New Size(XResBer, CInt(textSizeBig.Height * 1.5))
+                lblM.Location = New Point(DeltaX, CInt(vSFtop + vSFheight + textSizeBig.Height * (0.5 + (i - 1) * 1.5)))
+                lblM.Visible = False
+                Me.Controls.Add(lblM)
+            Next
+        End If
+    End Sub
+
     Private Sub btnAbbruch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAbbruch.Click
 
         Dim vDialogResult As DialogResult
@@ -103,7 +160,7 @@ Partial Public Class frmTOL
         ' While a task is still running, ask first and record the test as cancelled. After the
         ' last task, ExitSpielflaeche has already recorded completion, so the button (now "OK")
         ' closes without asking.
-        If vAktuelleAuNr <= vAufgaben.count(vAufgabenSerie) Then
+        If vAktuelleAuNr <= vAufgaben.AnzahlAufgaben(vAufgabenSerie) Then
             vDialogResult = MessageBox.Show("Wollen Sie die Ausführung des Tests abbrechen?", "Mitteilung", MessageBoxButtons.YesNo)
 
             If vDialogResult = System.Windows.Forms.DialogResult.Yes Then
@@ -153,7 +210,7 @@ Partial Public Class frmTOL
         ' Increment first. Going one past the last task ends the test.
         vAktuelleAuNr = vAktuelleAuNr + 1
 
-        If vAktuelleAuNr <= vAufgaben.count(vAufgabenSerie) Then
+        If vAktuelleAuNr <= vAufgaben.AnzahlAufgaben(vAufgabenSerie) Then
 
             Dim vAktAufgabe As clAufgaben.stcAufgabe = vAufgaben.Aufgabe(vAufgabenSerie, vAktuelleAuNr)
 
