@@ -166,7 +166,7 @@ Public Class clSpielFlaeche
             Dim inView As Boolean = vPosition.getKugelKoord(x, y, DurchmesserKugel)
             Using grafObj As Graphics = Graphics.FromImage(canvas.Image)
                 ' Any previous message in lblM1 is cleared on every accepted click.
-                CType(frm, frmTOL).ShowLabelMeldung("lblM1", "", True)
+                CType(frm, frmTOL).ShowLabelMeldung("lblM1", "", False)
                 grafObj.TextRenderingHint = TextRenderingHint.SingleBitPerPixelGridFit
                 If e.Button = Windows.Forms.MouseButtons.Left Then '1. Linke Maus
                     If inView = True Then 'wurde auf eine Kugel geklickt
