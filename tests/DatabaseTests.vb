@@ -66,10 +66,8 @@ Public Class DatabaseTests
     Public Sub StoringTheSamePatientTwiceIsRefused()
         StorePatient("Muster")
         Dim again As New clPatient("Muster", "Erika", "m"c, "20.05.1960", 10, 1, 1)
-        Using dlg As New DialogAnswer()
-            Assert.False(again.SavePatient())
-            Assert.Contains(dlg.Texts, Function(t) t.Contains("ist schon vorhanden"))
-        End Using
+        Assert.False(again.SavePatient())
+        Assert.Contains(Shown.Texts, Function(t) t.Contains("ist schon vorhanden"))
         Assert.Equal(-1, again.Id)
         ' A name alone is no duplicate.
         Assert.True(StorePatient("Muster", "21.05.1960").Id > 0)

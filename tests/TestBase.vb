@@ -10,8 +10,12 @@ Public MustInherit Class TestBase
     Implements IDisposable
 
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "planungstest-" & Guid.NewGuid().ToString("N"))
+    ''' <summary>Answers every dialog, so that none waits for a hand that is not there.</summary>
+    Protected ReadOnly Shown As New DialogAnswer()
 
     Protected Sub New()
+        ' The program writes and reads dates with the German regional settings.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Directory.CreateDirectory(Folder)
         Using con As New SqliteConnection("Data Source=" & Path.Combine(Folder, "planungstest.sdf"))
             con.Open()
@@ -30,6 +34,7 @@ Public MustInherit Class TestBase
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Shown.Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Dispose()
         Next
@@ -88,7 +93,7 @@ End Class
 
 ''' <summary>
 ''' Answers the program's own dialogs while a test runs: message boxes are closed with Answer and
-''' their texts kept; a file dialog gets FileName typed in.
+''' their texts kept; a file dialog is given FileName.
 ''' </summary>
 Public NotInheritable Class DialogAnswer
     Implements IDisposable
@@ -106,17 +111,23 @@ Public NotInheritable Class DialogAnswer
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles vTimer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             ' Dialogs of the Windows Forms library itself; the program's own forms are left alone.
-            If f.Visible AndAlso f.GetType().Assembly Is GetType(Form).Assembly AndAlso Not Dialogs.Contains(f.GetHashCode().ToString()) Then
-                Dialogs.Add(f.GetHashCode().ToString())
-                Texts.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f)))) & " " & f.Text)
-                If FileName IsNot Nothing AndAlso f.GetType().Name <> "MessageBoxForm" Then
-                    SendKeys.SendWait(FileName & "{ENTER}")
-                Else
-                    f.DialogResult = Answer
-                End If
+            If Not f.Visible OrElse f.GetType().Assembly IsNot GetType(Form).Assembly OrElse Dialogs.Contains(f.GetHashCode().ToString()) Then Continue For
+            Dialogs.Add(f.GetHashCode().ToString())
+            Texts.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) CStr(fi.GetValue(f)))) & " " & f.Text)
+            Dim nameBox As ComboBox = Children(Of ComboBox)(f).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+            If FileName IsNot Nothing AndAlso nameBox IsNot Nothing Then
+                ' A file dialog: its name box gets FileName and its upper button (Save, Open) confirms.
+                nameBox.Text = FileName
+                Children(Of Button)(f).OrderBy(Function(b) b.Top).First().PerformClick()
+            Else
+                f.DialogResult = Answer
             End If
         Next
     End Sub
+
+    Private Shared Function Children(Of T As Control)(ByVal c As Control) As IEnumerable(Of T)
+        Return c.Controls.OfType(Of T)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(child) Children(Of T)(child)))
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         vTimer.Dispose()
