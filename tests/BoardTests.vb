@@ -26,9 +26,14 @@ Public Class BoardTests
         board.SpielFlaeche_Click(canvas, Slot(2, 1))
         board.SpielFlaeche_Click(canvas, Slot(3, 1))
         Assert.Equal("Dieser Zug ist nicht möglich.", frm.Controls.Find("lblM1", True)(0).Text)
-        ' A right click drops a selection.
+        ' A selected ball is framed; a right click drops the selection and its frame.
+        Dim bmp As Bitmap = CType(canvas.Image, Bitmap)
         board.SpielFlaeche_Click(canvas, Slot(1, 1))
+        Assert.Equal(Color.Black.ToArgb(), bmp.GetPixel(120, 140).ToArgb())
+        Assert.Equal(Color.Black.ToArgb(), bmp.GetPixel(90, 126).ToArgb())
         board.SpielFlaeche_Click(canvas, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+        Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(120, 140).ToArgb())
+        Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(90, 126).ToArgb())
         board.SpielFlaeche_Click(canvas, Slot(1, 1))
         board.SpielFlaeche_Click(canvas, Slot(3, 1))
         Assert.False(frm.Controls.Find("lblM1", True)(0).Visible)
@@ -49,7 +54,6 @@ Public Class BoardTests
         Assert.Equal("1", frm.Controls.Find("lblE4", True)(0).Text)
         Assert.True(frm.btnWeiter.Enabled)
         ' The balls stand where they were moved, and the emptied slot shows the board again.
-        Dim bmp As Bitmap = CType(canvas.Image, Bitmap)
         Assert.Equal(Color.Red.ToArgb(), bmp.GetPixel(300, 147).ToArgb())
         Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(300, 107).ToArgb())
         Assert.Equal(Color.Yellow.ToArgb(), bmp.GetPixel(100, 147).ToArgb())
