@@ -62,20 +62,36 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub AbbruchAsksAndClosesTheRunAsAborted()
-        Patient = New clPatient()
-        Patient.addTest(CStr(Now), "B", "")
-        Dim frm As frmTOL = Global.Planungstest.My.MyProject.Forms.frmTOL
-        frm.Show()
-        Assert.Equal("2", frm.Controls.Find("lblE2", True)(0).Text)
-        Shown.Answer = DialogResult.No
-        frm.btnAbbruch.PerformClick()
+    Public Sub TestStartenOpensTheBoardsAndSavesTheAbortedRunOfAStoredPatient()
+        Patient = StorePatient("Muster")
+        Patient.addTest(CStr(Now), "B", "Verlaufssuntersuchung")
+        Dim main As New frmMain()
+        main.Show()
+        Dim asked As String = Nothing
+        Dim abbruch As New Timer With {.Interval = 300}
+        AddHandler abbruch.Tick,
+            Sub()
+                Dim tol As frmTOL = Application.OpenForms.OfType(Of frmTOL)().FirstOrDefault(Function(f) f.Visible)
+                If tol Is Nothing Then Return
+                abbruch.Stop()
+                Assert.Equal("2", tol.Controls.Find("lblE2", True)(0).Text)
+                ' No keeps the run going; Yes ends it.
+                Shown.Answer = DialogResult.No
+                tol.btnAbbruch.PerformClick()
+                asked = Patient.getTest().Status
+                Shown.Answer = DialogResult.Yes
+                tol.btnAbbruch.PerformClick()
+            End Sub
+        abbruch.Start()
+        main.btnTestStarten.PerformClick()
+        abbruch.Dispose()
+
         Assert.Contains(Shown.Texts, Function(t) t.Contains("Wollen Sie die Ausführung des Tests abbrechen?"))
-        Assert.Null(Patient.getTest().Status)
-        Shown.Answer = DialogResult.Yes
-        frm.btnAbbruch.PerformClick()
-        Assert.Equal("Test abgebrochen", Patient.getTest().Status)
-        Assert.Equal(DialogResult.OK, frm.DialogResult)
+        Assert.Null(asked)
+        Dim list As DataTable = TestList()
+        Assert.Equal(1, list.Rows.Count)
+        Assert.Equal("Test abgebrochen", list.Rows(0)("Status"))
+        Assert.Equal("B", list.Rows(0)("Serie"))
     End Sub
 
     <Fact>
