@@ -42,9 +42,9 @@ Public Class frmPatDaten
             txtbxAusbildungsJahre.Text = Patient.AusbildungsJahre.ToString
             'Radiobuttons setzen
             If Patient.Geschlecht = "w" Then
-                rdbtnWeiblich.Select()
+                rdbtnWeiblich.Checked = True
             Else
-                rdbtnMaennlich.Select()
+                rdbtnMaennlich.Checked = True
             End If
             cmbxAusbildung.SelectedValue = Patient.Id_Ausbildung
             cmbxDiagnose.SelectedValue = Patient.Id_Diagnose
@@ -72,7 +72,7 @@ Public Class frmPatDaten
             sd.setcmbxData("tb_diagnose", "bezeichnung", cmbxDiagnose)
             sd.close()
             'Geschlecht auswählen (Default: weiblich)
-            rdbtnWeiblich.Select()
+            rdbtnWeiblich.Checked = True
         Else
             'Textfelder füllen
             txtbxName.Text = Patient.Name
@@ -82,9 +82,9 @@ Public Class frmPatDaten
             txtbxAusbildungsJahre.Text = Patient.AusbildungsJahre.ToString
             'radiobuttons setzen
             If Patient.Geschlecht = "w" Then
-                rdbtnWeiblich.Select()
+                rdbtnWeiblich.Checked = True
             Else
-                rdbtnMaennlich.Select()
+                rdbtnMaennlich.Checked = True
             End If
 
             Try
@@ -102,8 +102,8 @@ Public Class frmPatDaten
         'Startaufgabenserie für Eingangstest wählen
         grpbxAufgabenserie.Enabled = True
         grpbxZeitpunkt.Enabled = True
-        rdbtnSerieA.Select()
-        rdbtnEingang.Select()
+        rdbtnSerieA.Checked = True
+        rdbtnEingang.Checked = True
         ' Name als aktives Feld anzeigen
         txtbxName.Focus()
     End Sub

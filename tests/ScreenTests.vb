@@ -96,21 +96,34 @@ Public Class ScreenTests
 
     <Fact>
     Public Sub PatientSearchTakesOverAPatientAndLoeschenDeletesItsTests()
-        Dim stored As clPatient = StorePatient("Muster")
+        Dim stored As New clPatient("Muster", "Max", "m"c, "20.05.1960", 13, 3, 2)
+        Assert.True(stored.SavePatient())
         SaveRun(stored, {3, 4, 5, 6, 7, 8})
         configData.EnablePatientLoeschenOK = "j"
-        Dim frm As New frmPatientenListe()
-        frm.Show()
+        ' Suchen in the patient form shows the list as a dialog; its row is taken over with Übernehmen.
+        Dim daten As New frmPatDaten()
+        daten.Show()
+        Dim frm As frmPatientenListe = Planungstest.My.MyProject.Forms.frmPatientenListe
+        Dim takeOver As EventHandler = Nothing
+        takeOver = Sub(s, e)
+                       RemoveHandler frm.Shown, takeOver
+                       frm.dtgrdvwPatLst.Rows(0).Selected = True
+                       frm.btnOK.PerformClick()
+                   End Sub
+        AddHandler frm.Shown, takeOver
+        daten.btnPatientenListe.PerformClick()
         Assert.False(frm.dtgrdvwPatLst.Columns("id").Visible)
         Assert.False(frm.btnImport.Enabled)
-        frm.dtgrdvwPatLst.Rows(0).Selected = True
-        frm.btnOK.PerformClick()
         Assert.Equal(stored.Id, Patient.Id)
         Assert.Equal("20.05.1960", Patient.Geburtsdatum)
-        Assert.Equal("w"c, Patient.Geschlecht)
+        Assert.Equal("m"c, Patient.Geschlecht)
         Assert.Equal(3, Patient.Id_Ausbildung)
         Assert.Equal(13, Patient.AusbildungsJahre)
+        Assert.Equal("Max", daten.txtbxVorname.Text)
+        Assert.True(daten.rdbtnMaennlich.Checked)
+        Assert.False(daten.rdbtnWeiblich.Checked)
 
+        frm.Show()
         frm.dtgrdvwPatLst.Rows(0).Selected = True
         frm.btnLoeschen.PerformClick()
         Assert.Equal(0, frm.dtgrdvwPatLst.Rows.Count)
