@@ -151,6 +151,7 @@ Public Class clPosition
 					Dim pen As New Pen(Color.Black)
 
 					g.DrawRectangle(pen, vPosition(StabIndex, HoeheIndex).vMarker)
+					pen.Dispose()
 					canvas.Invalidate(vPosition(StabIndex, HoeheIndex).vMarkerSF)
 
 					vPosition(StabIndex, HoeheIndex).vIsMarked = True
@@ -218,8 +219,8 @@ Public Class clPosition
 
 		moveRec = New Rectangle
 		' Step size in pixels for all three animation legs, e.g. vMoveHoeheMax 100 gives 2 pixels
-		' per frame.
-		vy = CInt(vMoveHoeheMax / 50)
+		' per frame, and at least 1 so that a low lift height still ends.
+		vy = Math.Max(1, CInt(vMoveHoeheMax / 50))
 
 		For StabIndex = 0 To 2
 			For HoeheIndex = 0 To StabIndex
@@ -275,7 +276,7 @@ Public Class clPosition
 										y1 = vMoveHoeheMax
 									End If
 
-									moveRec.Y = y1 - Radius
+									moveRec.Y = y1 - Radius - 1
 									g.DrawImageUnscaled(vPosition(StabIndex, HoeheIndex).Kugel.KugelBmp, moveRec.X, moveRec.Y)
 									canvas.Invalidate(moveRec)
 

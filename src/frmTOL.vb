@@ -164,8 +164,9 @@ Partial Public Class frmTOL
             vDialogResult = MessageBox.Show("Wollen Sie die Ausführung des Tests abbrechen?", "Mitteilung", MessageBoxButtons.YesNo)
 
             If vDialogResult = System.Windows.Forms.DialogResult.Yes Then
-                vZielflaeche.destroy()
-                vSpielflaeche.destroy()
+                ' Without tasks no boards were made.
+                vZielflaeche?.destroy()
+                vSpielflaeche?.destroy()
 
                 Patient.Set_Status("Test abgebrochen")
 

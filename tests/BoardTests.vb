@@ -1,3 +1,5 @@
+Imports Mono.Data.Sqlite
+
 ''' <summary>The test run: the board, its rules and the saved run.</summary>
 Public Class BoardTests
     Inherits TestBase
@@ -59,6 +61,13 @@ Public Class BoardTests
         Assert.Equal(Color.Yellow.ToArgb(), bmp.GetPixel(100, 147).ToArgb())
         Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(212, 147).ToArgb())
         Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(212, 128).ToArgb())
+
+        ' On a low board the ball is lifted only a few pixels, and its move still ends.
+        Dim klein As New clSpielFlaeche(frm, 1, 0, 250, 150, 300, Color.DarkGray, Color.White)
+        klein.paint(3, aufgaben.Aufgabe("B"c, 3))
+        klein.SpielFlaeche_Click(Nothing, New MouseEventArgs(MouseButtons.Left, 1, 150, 80, 0))
+        klein.SpielFlaeche_Click(Nothing, New MouseEventArgs(MouseButtons.Left, 1, 75, 110, 0))
+        Assert.Equal("1", frm.Controls.Find("lblE3", True)(0).Text)
     End Sub
 
     <Fact>
@@ -92,6 +101,22 @@ Public Class BoardTests
         Assert.Equal(1, list.Rows.Count)
         Assert.Equal("Test abgebrochen", list.Rows(0)("Status"))
         Assert.Equal("B", list.Rows(0)("Serie"))
+    End Sub
+
+    <Fact>
+    Public Sub AbbruchEndsARunWhoseSerieHasNoTasks()
+        Using con As New SqliteConnection("Data Source=" & Path.Combine(Folder, "planungstest.sdf")), cmd As SqliteCommand = con.CreateCommand()
+            con.Open()
+            cmd.CommandText = "DELETE FROM tb_aufgaben"
+            cmd.ExecuteNonQuery()
+        End Using
+        Patient = New clPatient()
+        Patient.addTest(CStr(Now), "A", "")
+        Dim tol As New frmTOL()
+        tol.Show()
+        Shown.Answer = DialogResult.Yes
+        tol.btnAbbruch.PerformClick()
+        Assert.Equal("Test abgebrochen", Patient.getTest().Status)
     End Sub
 
     <Fact>
