@@ -42,7 +42,8 @@ Public Class clAufgaben
 
     ''' <summary>
     ''' With practice tasks, AuNr runs across both lists: with 2 practice tasks, 1 and 2 are "U"
-    ''' tasks and 3 is task 1 of Serie.
+    ''' tasks and 3 is task 1 of Serie. Without them, AuNr is the serie's own number. A number that
+    ''' no task has gives an empty task.
     ''' </summary>
     Public ReadOnly Property Aufgabe(ByVal Serie As Char, ByVal AuNr As Integer, Optional ByVal mitUebungsAufgaben As Boolean = True) As stcAufgabe
         Get
@@ -63,14 +64,20 @@ Public Class clAufgaben
                         If rtn.serie = Serie And rtn.aunr = AuNrTemp Then Exit For
                     Next
                 End If
+            Else
+                For i = 0 To vAufgLst.Count - 1
+                    rtn = vAufgLst.Item(i)
+                    If rtn.serie = Serie And rtn.aunr = AuNrTemp Then Exit For
+                Next
             End If
+            If i = vAufgLst.Count Then rtn = New stcAufgabe
             Return rtn
 
         End Get
     End Property
     ''' <summary>
-    ''' Looks up by the serie's own number, without the practice offset used by Aufgabe; on an empty
-    ''' list the result is Nothing.
+    ''' Looks up by the serie's own number, without the practice offset used by Aufgabe; when no task
+    ''' matches the result is Nothing.
     ''' </summary>
     Public ReadOnly Property ZielPosition(ByVal Serie As Char, ByVal AuNr As Integer) As clPosition
         Get
@@ -80,6 +87,7 @@ Public Class clAufgaben
                 rtn = vAufgLst.Item(i)
                 If rtn.serie = Serie And rtn.aunr = AuNr Then Exit For
             Next
+            If i = vAufgLst.Count Then rtn = New stcAufgabe
             Return rtn.ZielPosition
         End Get
     End Property
@@ -94,6 +102,7 @@ Public Class clAufgaben
                 rtn = vAufgLst.Item(i)
                 If rtn.serie = Serie And rtn.aunr = AuNr Then Exit For
             Next
+            If i = vAufgLst.Count Then rtn = New stcAufgabe
             Return rtn.StartPosition
         End Get
     End Property

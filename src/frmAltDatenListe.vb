@@ -213,8 +213,8 @@ Public Class frmAltDatenListe
 
                         vPatient.addTest(vTestDatum, vAufgabenSerie, vTestStatus)
                         vPatient.Set_Status(vStatus)
-                        vPatient.Set_StartZeitpunkt(vTestDatum & " " & vTestZeit)
-                        vPatient.Set_EndZeitpunkt(vTestDatum & " " & vTestZeit)
+                        vPatient.Set_StartZeitpunkt(vTestDatum)
+                        vPatient.Set_EndZeitpunkt(vTestDatum)
 
                         ' Six tasks numbered 1 to 6, with vNMin running from 3 to 8.
                         For AuNr As Integer = 0 To (5)

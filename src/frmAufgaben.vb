@@ -3,11 +3,11 @@ Public Class frmAufgaben
     Dim YRes As Integer = Screen.PrimaryScreen.Bounds.Height    ' ...Bildschirmauflösung bestimmen (bspw. 1024x768)
     ''' <summary>
     ''' Width of a 4:3 area at the screen height, centred by DeltaX; at 1920x1080 this gives 1440
-    ''' and a margin of 240.
+    ''' and a margin of 240. On screens narrower than 4:3, such as 1280x1024, it is the screen width.
     ''' </summary>
-    Dim XResBer As Integer = CInt(YRes / 0.75)
+    Dim XResBer As Integer = CInt(Math.Min(XRes, YRes / 0.75))
     ''' <summary>
-    ''' On screens narrower than 4:3, such as 1280x1024, this is negative (-42).
+    ''' On screens narrower than 4:3 this is 0.
     ''' </summary>
     Dim DeltaX As Integer = CInt(Math.Truncate((XRes - XResBer) / 2))
     Private vSpielflaeche As clSpielFlaeche
@@ -125,8 +125,7 @@ Public Class frmAufgaben
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub frmInit()
-        ' These clamps run in Load, after New has already used XResBer and DeltaX for the layout,
-        ' so they only change the exit button.
+        ' XResBer and DeltaX are already kept within the screen where they are declared.
         If XResBer > XRes Then
             XResBer = XRes
         End If

@@ -29,6 +29,10 @@ Public Class DatabaseTests
         Dim uebung As clAufgaben.stcAufgabe = a.Aufgabe("B"c, 2)
         Assert.Equal("U"c, uebung.serie)
         Assert.Equal(3, uebung.zuege)
+        ' Without practice tasks the number is the serie's own.
+        Dim ohne As clAufgaben.stcAufgabe = a.Aufgabe("B"c, 2, False)
+        Assert.Equal("B"c, ohne.serie)
+        Assert.Equal(4, ohne.zuege)
         For n As Integer = 1 To 6
             Dim t As clAufgaben.stcAufgabe = a.Aufgabe("B"c, n + 2)
             Assert.Equal("B"c, t.serie)
@@ -81,8 +85,8 @@ Public Class DatabaseTests
         imp.Diagnose = "Demenz"
         imp.addTest("10.12.2026 09:30:00", "B-Form", "Verlaufssuntersuchung")
         imp.Set_Status("Test abgeschlossen")
-        imp.Set_StartZeitpunkt("10.12.2026 09:30:00 09:30:00")
-        imp.Set_EndZeitpunkt("10.12.2026 09:30:00 09:30:00")
+        imp.Set_StartZeitpunkt("10.12.2026 09:30:00")
+        imp.Set_EndZeitpunkt("10.12.2026 09:30:00")
         For au As Integer = 1 To 6
             imp.addAufgabe(au, au + 2)
             imp.addZugZeiten(au, 1, 3000, 0, 0)
@@ -98,6 +102,7 @@ Public Class DatabaseTests
         Assert.Equal("Studium", p.Ausbildung)
         Assert.Equal("Demenz", p.Diagnose)
         Assert.Equal("10.12.2026", p.getTest().TestDatumTag)
+        Assert.Equal("09:30:00", p.getTest().TestStartZeitpunkt)
         Assert.Equal(6, p.getTest().TestErgebnisse.Count)
         Assert.Equal("3,00", p.getTest().getTestWerte(6).ZugZeiten)
     End Sub
