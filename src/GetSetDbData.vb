@@ -135,7 +135,8 @@ Public Class GetSetDbData
 #Region "Patientenliste"
     ''' <summary>
     ''' Lists all patients. The left join keeps patients without an education entry, shown as "-".
-    ''' The id columns stay in the table for later lookups.
+    ''' The id columns stay in the table for later lookups and are hidden in the grid again after
+    ''' each load, which makes the grid's columns anew.
     ''' </summary>
     Public Sub loadPatLst(ByVal dtgrdvwPatLst As DataGridView)
         Dim gResult As Integer
@@ -150,6 +151,9 @@ Public Class GetSetDbData
             Dim vPatientenTbl As New DataTable
             da.Fill(vPatientenTbl)
             dtgrdvwPatLst.DataSource = vPatientenTbl
+            dtgrdvwPatLst.Columns("id").Visible = False
+            dtgrdvwPatLst.Columns("id_ausbildung").Visible = False
+            dtgrdvwPatLst.Columns("id_diagnose").Visible = False
         Catch ex As Exception
             MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -601,8 +605,8 @@ Public Class GetSetDbData
                             ' 25.
                             vZiffernwert_t1_pos_zeit = vFehlerN_min / vErgNr
 
-                            'Konvertierung von Sekunden in Prozent
-                            vPdiff_t1_pos_u_zeit_zu_koord = vZugzeit_1 * 100 / vGesamtZugseit_AU
+                            'Konvertierung von Sekunden in Prozent (0 without move times)
+                            vPdiff_t1_pos_u_zeit_zu_koord = If(vGesamtZugseit_AU > 0, vZugzeit_1 * 100 / vGesamtZugseit_AU, 0)
 
                             ' Task numbers 1 to 6 pick norm table 4 to 9 for the raw value and
                             ' table 11 to 16 for the age- and education-corrected time share.

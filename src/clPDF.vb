@@ -283,7 +283,7 @@ Public Class clPDF
                         ' it stays visible after the 70-character cut below.
                         If pdfPageText.ToUpper().IndexOf("Aufgabe abgebrochen".ToUpper()) > -1 Then
                             iNumAbgebr += 1
-                            pdfPageText = "Aufgabe abgebrochen - " & pdfPageText.Replace("Aufgabe abgebrochen", "").Trim()
+                            pdfPageText = "Aufgabe abgebrochen - " & Replace(pdfPageText, "Aufgabe abgebrochen", "", Compare:=CompareMethod.Text).Trim()
                         End If
                         ' A longer text keeps its first 69 characters plus "...", which makes 72
                         ' in all. A text of exactly 70 characters is printed unchanged.
@@ -482,9 +482,11 @@ Public Class clPDF
                             pdfPageText = "Auswertung"
                             graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
 
-                            pdfPageText = "Der Patient ist älter als #PatientMaxAlter Jahre. " & vbCrLf & "Eine Auswertung wird nicht erstellt."
+                            pdfPageText = "Der Patient ist älter als #PatientMaxAlter Jahre."
                             pdfPageText = pdfPageText.Replace("#PatientMaxAlter", (90).ToString())
                             graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            ' DrawString breaks no lines, so the second line is drawn on its own.
+                            graph.DrawString("Eine Auswertung wird nicht erstellt.", iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1) + iTextHeight, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
                         End If
                     Else
                         'Test abgebrochen

@@ -105,7 +105,8 @@ Public Class clSpielFlaeche
 
         X1S2 = CInt(X1S1 + AbstandMittelLinien)
         Y1S2 = OberkanteStab2
-        X2S2 = CInt(X1S2 + BreiteStab + Y2S2 = Y1S2 + HoeheStab2 + 1)
+        X2S2 = CInt(X1S2 + BreiteStab)
+        Y2S2 = CInt(Y1S2 + HoeheStab2 + 1)
 
         X1S3 = CInt(X1S2 + AbstandMittelLinien)
         Y1S3 = OberkanteStab3
@@ -268,7 +269,10 @@ Public Class clSpielFlaeche
         Dim brushStab As New SolidBrush(vStabFarbe)
         Dim penStift As New Pen(Color.Black)
 
-        ' Each call draws onto a new bitmap of canvas size, replacing the former image.
+        ' Each call draws onto a new bitmap of canvas size, replacing the former image, which is
+        ' released with its Graphics.
+        g?.Dispose()
+        canvas.Image?.Dispose()
         canvas.Image = New Bitmap(widthCanvas, heightCanvas)
 
         g = Graphics.FromImage(canvas.Image)
