@@ -370,6 +370,11 @@ Public Class clSpielFlaeche
         vPosition.createKugeln(RadiusKugel)
         vPosition.paint(g)
 
+        ' Brushes, pen and format are released once all drawing on g is done.
+        brushStab.Dispose()
+        penStift.Dispose()
+        brushFont.Dispose()
+        sf.Dispose()
         canvas.Invalidate()
         canvas.Visible = True
 
