@@ -140,8 +140,8 @@ Public Class clSpielFlaeche
 
         vTyp = typ
 
-        ' Only type 1 reacts to clicks; types 2 to 4 are display-only boards.
-        If vTyp = 1 Then 'Interaktives Element
+        ' Only the play board reacts to clicks; the other types are display-only boards.
+        If vTyp = typSpielflaeche.canvasSpiel Then 'Interaktives Element
             AddHandler canvas.Click, AddressOf SpielFlaeche_Click
         End If
     End Sub
@@ -291,7 +291,7 @@ Public Class clSpielFlaeche
         Dim sf As New StringFormat
         Dim brushFont As New SolidBrush(Color.Black)
         ' Setzen der Startpositions-Kugeln und gleich markieren...    
-        If vTyp = 1 Then 'Iteraktives Element
+        If vTyp = typSpielflaeche.canvasSpiel Then 'Iteraktives Element
             ' NB: Funktioniert nur, wenn die Kugel in der Vorlage auch auf das Stäbchen gestellt worden ist.
             mGlobal.ZeitmessungStart()
             vPosition = vAufgabe.StartPosition
@@ -321,7 +321,7 @@ Public Class clSpielFlaeche
             Me.vNMove = 0
             Me.vNError = 0
             vEnableCanvasClick = True
-        ElseIf vTyp = 2 Then 'Vorgabe-Kugelposition am oberen Bildrand zu Einstellung & als Ziel
+        ElseIf vTyp = typSpielflaeche.canvasZiel Then 'Vorgabe-Kugelposition am oberen Bildrand zu Einstellung & als Ziel
             vPosition = vAufgabe.ZielPosition
 
             sf.Alignment = StringAlignment.Near
@@ -334,7 +334,7 @@ Public Class clSpielFlaeche
             vPosition.setKugelPositionKoordinaten(3, 3, Stab3, Me.oben)
             CType(frm, frmTOL).ShowLabelErg(False)
             CType(frm, frmTOL).ShowLabelMeldung(False)
-        ElseIf vTyp = 3 Then 'Zeige Vorgabe der Kugeln für Startposition
+        ElseIf vTyp = typSpielflaeche.canvasShowSpiel Then 'Zeige Vorgabe der Kugeln für Startposition
             vPosition = vAufgabe.StartPosition
             sf.Alignment = StringAlignment.Near
 
@@ -350,7 +350,7 @@ Public Class clSpielFlaeche
             vPosition.setKugelPositionKoordinaten(3, 1, Stab3, Me.unten)
             vPosition.setKugelPositionKoordinaten(3, 2, Stab3, Me.mitte)
             vPosition.setKugelPositionKoordinaten(3, 3, Stab3, Me.oben)
-        ElseIf vTyp = 4 Then 'Zeige Kugeln für Zielposition
+        ElseIf vTyp = typSpielflaeche.canvasShowZiel Then 'Zeige Kugeln für Zielposition
             vPosition = vAufgabe.ZielPosition
             sf.Alignment = StringAlignment.Near
 

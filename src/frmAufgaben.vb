@@ -68,8 +68,8 @@ Public Class frmAufgaben
         For aunr As Integer = 1 To vAufgaben("A"c, True)
             ' Row n starts at vtop*(2n-1), so each task gets two vtop of height: 60, 180, 300 at
             ' vtop 60.
-            vSpielflaeche = New clSpielFlaeche(Me, 3, vSFleft, vtop * (aunr * 2 - 1), vHeight, vWidth, StabFarbe, HinterGrundFarbeSpielFlaeche)
-            vZielflaeche = New clSpielFlaeche(Me, 4, vZFleft, vtop * (aunr * 2 - 1), vHeight, vWidth, StabFarbe, HinterGrundFarbeSpielFlaeche)
+            vSpielflaeche = New clSpielFlaeche(Me, typSpielflaeche.canvasShowSpiel, vSFleft, vtop * (aunr * 2 - 1), vHeight, vWidth, StabFarbe, HinterGrundFarbeSpielFlaeche)
+            vZielflaeche = New clSpielFlaeche(Me, typSpielflaeche.canvasShowZiel, vZFleft, vtop * (aunr * 2 - 1), vHeight, vWidth, StabFarbe, HinterGrundFarbeSpielFlaeche)
             vAktuelleAuNr = vAktuelleAuNr + 1
             Dim Aufgabe As clAufgaben.stcAufgabe = vAufgaben.Aufgabe("A"c, vAktuelleAuNr, True)
             If vAktuelleAuNr <= vNUeb Then
@@ -100,8 +100,8 @@ Public Class frmAufgaben
         vAktuelleAuNr = vNUeb
         'show rest
         For aunr As Integer = vNUeb + 1 To vAufgaben("B"c, True)
-            vSpielflaeche = New clSpielFlaeche(Me, 3, vSFleft + vWidth * 5, vtop * (aunr * 2 - 1), vHeight, vWidth, StabFarbe, HinterGrundFarbeSpielFlaeche)
-            vZielflaeche = New clSpielFlaeche(Me, 4, vZFleft + vWidth * 5, vtop * (aunr * 2 - 1), vHeight, vWidth, StabFarbe, HinterGrundFarbeSpielFlaeche)
+            vSpielflaeche = New clSpielFlaeche(Me, typSpielflaeche.canvasShowSpiel, vSFleft + vWidth * 5, vtop * (aunr * 2 - 1), vHeight, vWidth, StabFarbe, HinterGrundFarbeSpielFlaeche)
+            vZielflaeche = New clSpielFlaeche(Me, typSpielflaeche.canvasShowZiel, vZFleft + vWidth * 5, vtop * (aunr * 2 - 1), vHeight, vWidth, StabFarbe, HinterGrundFarbeSpielFlaeche)
             vAktuelleAuNr = vAktuelleAuNr + 1
             Dim Aufgabe As clAufgaben.stcAufgabe = vAufgaben.Aufgabe("B"c, vAktuelleAuNr, True)
             vZielflaeche.paint(vAktuelleAuNr - vNUeb, Aufgabe)

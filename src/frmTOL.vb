@@ -77,9 +77,9 @@ Partial Public Class frmTOL
         ' erste Aufgabe bestimmen und anzeigen
         If vAufgaben.AnzahlAufgaben(vAufgabenSerie) > 0 Then
 
-            vZielflaeche = New clSpielFlaeche(Me, 2, vZFleft, vZFtop, vZFheight, vZFwidth, StabFarbe, HinterGrundFarbeZielFlaeche)
+            vZielflaeche = New clSpielFlaeche(Me, typSpielflaeche.canvasZiel, vZFleft, vZFtop, vZFheight, vZFwidth, StabFarbe, HinterGrundFarbeZielFlaeche)
 
-            vSpielflaeche = New clSpielFlaeche(Me, 1, vSFleft, vSFtop, vSFheight, vSFwidth, StabFarbe, HinterGrundFarbeSpielFlaeche, Patient)
+            vSpielflaeche = New clSpielFlaeche(Me, typSpielflaeche.canvasSpiel, vSFleft, vSFtop, vSFheight, vSFwidth, StabFarbe, HinterGrundFarbeSpielFlaeche, Patient)
 
             vAktuelleAuNr = 1
 

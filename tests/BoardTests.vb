@@ -20,7 +20,7 @@ Public Class BoardTests
         aufgaben.loadAufgaben()
         Dim aufgabe As clAufgaben.stcAufgabe = aufgaben.Aufgabe("A"c, 3)
         Patient.addAufgabe(3, aufgabe.zuege)
-        Dim board As New clSpielFlaeche(frm, 1, 0, 0, 200, 400, Color.DarkGray, Color.White, Patient)
+        Dim board As New clSpielFlaeche(frm, typSpielflaeche.canvasSpiel, 0, 0, 200, 400, Color.DarkGray, Color.White, Patient)
         board.paint(3, aufgabe)
         Dim canvas As PictureBox = frm.Controls.OfType(Of PictureBox)().First(Function(c) c.Width = 400 AndAlso c.Height = 200)
 
@@ -63,7 +63,7 @@ Public Class BoardTests
         Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(212, 128).ToArgb())
 
         ' On a low board the ball is lifted only a few pixels, and its move still ends.
-        Dim klein As New clSpielFlaeche(frm, 1, 0, 250, 150, 300, Color.DarkGray, Color.White)
+        Dim klein As New clSpielFlaeche(frm, typSpielflaeche.canvasSpiel, 0, 250, 150, 300, Color.DarkGray, Color.White)
         klein.paint(3, aufgaben.Aufgabe("B"c, 3))
         klein.SpielFlaeche_Click(Nothing, New MouseEventArgs(MouseButtons.Left, 1, 150, 80, 0))
         klein.SpielFlaeche_Click(Nothing, New MouseEventArgs(MouseButtons.Left, 1, 75, 110, 0))
