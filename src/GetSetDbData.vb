@@ -13,7 +13,7 @@ Public Class GetSetDbData
         Try
             con = New SqlServerCe.SqlCeConnection("Data Source=|DataDirectory|\" & "planungstest.sdf;Password=<password>")
         Catch ex As Exception
-            MessageBox.Show("Fehler bei Verbindung zur Datenbank: " & vbNewLine & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgConnect & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Throw ex
         End Try
     End Sub
@@ -59,7 +59,7 @@ Public Class GetSetDbData
             cmbBox.DisplayMember = colName
             cmbBox.ValueMember = "id"
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", tblName) & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgSelect.Replace("#TabName", tblName) & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -85,7 +85,7 @@ Public Class GetSetDbData
             Next
 
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_config") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgSelect.Replace("#TabName", "tb_config") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
         End Try
 
@@ -122,7 +122,7 @@ Public Class GetSetDbData
 
             saveConfigData = gResult
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Aktualisieren in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_config") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgUpdate.Replace("#TabName", "tb_config") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' The count so far is returned. Updates made before the error stay in the database
             ' because no transaction is used.
             saveConfigData = gResult
@@ -155,7 +155,7 @@ Public Class GetSetDbData
             dtgrdvwPatLst.Columns("id_ausbildung").Visible = False
             dtgrdvwPatLst.Columns("id_diagnose").Visible = False
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgSelect.Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -187,9 +187,9 @@ Public Class GetSetDbData
             ' A duplicate is recognized by the text of the database error, so this branch only
             ' works while the engine reports its messages in German.
             If ex.Message.Contains("In einen eindeutigen Index kann kein doppelter Wert eingefügt werden") Then
-                MessageBox.Show(("Der Patient: #Name, #Vorname, Geburtsdatum: #GebDatum ist schon vorhanden." & vbNewLine & "Bitte wählen Sie den Patienten nach Betätigung des Suchen-Buttons in der Liste aus.").Replace("#Name", Name).Replace("#Vorname", Vorname).Replace("#GebDatum", GebDatum), "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(MsgPatientSchonVorhanden.Replace("#Name", Name).Replace("#Vorname", Vorname).Replace("#GebDatum", GebDatum), "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
-                MessageBox.Show(("Fehler beim Einfügen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(ErrMsgInsert.Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
             insertPatData = vID_patient
         Finally
@@ -216,7 +216,7 @@ Public Class GetSetDbData
 
             updatePatData = True
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Aktualisieren in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgUpdate.Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             updatePatData = False
         Finally
         End Try
@@ -238,7 +238,7 @@ Public Class GetSetDbData
 
             deletePatData = gResult
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Löschen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgDelete.Replace("#TabName", "tb_patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             deletePatData = gResult
         Finally
         End Try
@@ -258,7 +258,7 @@ Public Class GetSetDbData
             da.Fill(gAufgabenTable)
             loadAufgabenLst = gAufgabenTable
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_aufgaben") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgSelect.Replace("#TabName", "tb_aufgaben") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             loadAufgabenLst = gAufgabenTable
         End Try
     End Function
@@ -287,7 +287,7 @@ Public Class GetSetDbData
 
             insertTest = vId_Test
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Einfügen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_test") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgInsert.Replace("#TabName", "tb_test") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             insertTest = vId_Test
         Finally
         End Try
@@ -319,7 +319,7 @@ Public Class GetSetDbData
 
             insertTestWerte = vId_Test
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Einfügen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_testwerte") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgInsert.Replace("#TabName", "tb_testwerte") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             insertTestWerte = vId_Test
         Finally
         End Try
@@ -350,7 +350,7 @@ Public Class GetSetDbData
 
             insertTestZeiten = vTest_id
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Einfügen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_zugzeiten") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgInsert.Replace("#TabName", "tb_zugzeiten") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             insertTestZeiten = vTest_id
         Finally
         End Try
@@ -376,7 +376,7 @@ Public Class GetSetDbData
             da.Fill(vDatatable)
             dtgrdvwTestErgebnisLst.DataSource = vDatatable
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_patient/tb_test") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgSelect.Replace("#TabName", "tb_patient/tb_test") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -676,7 +676,7 @@ Public Class GetSetDbData
                     ' without correction. Table 3 takes summed minimal moves over summed moves
                     ' used, e.g. 30 over 40 gives 0.75, shown as "0,75", and corrects that ratio
                     ' for age and education.
-                    If (vGesamtErgebnisse = 6) Then
+                    If (vGesamtErgebnisse = nAufgaben) Then
                         Dim vGesamtFehler_tab10 As Single = vFehlersumme
                         Dim vGesamtFehler_tab11 As Single = vFehlersumme
                         vAwZ_Wert_Tab10 = vNormWerte.getZ_Wert(10, vGesamtFehler_tab10)
@@ -705,7 +705,7 @@ Public Class GetSetDbData
             End If
 
         Catch ex As Exception
-            MessageBox.Show(("Fehler in Klasse <#ClassName>: " & vbNewLine).Replace("#ClassName", "GetSetDbData") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgClass.Replace("#ClassName", "GetSetDbData") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -725,7 +725,7 @@ Public Class GetSetDbData
 
             deleteTest = gResult
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Löschen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_test") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgDelete.Replace("#TabName", "tb_test") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             deleteTest = gResult
         Finally
         End Try
@@ -741,7 +741,7 @@ Public Class GetSetDbData
 
             deleteTestWerte = gResult
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Löschen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_testwerte") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgDelete.Replace("#TabName", "tb_testwerte") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             deleteTestWerte = gResult
         Finally
         End Try
@@ -756,7 +756,7 @@ Public Class GetSetDbData
 
             deleteTestZeiten = gResult
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Löschen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_zugzeiten") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgDelete.Replace("#TabName", "tb_zugzeiten") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             deleteTestZeiten = gResult
         Finally
         End Try
@@ -772,7 +772,7 @@ Public Class GetSetDbData
 
             deleteTestZeiten = gResult
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Löschen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_zugzeiten") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgDelete.Replace("#TabName", "tb_zugzeiten") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             deleteTestZeiten = gResult
         Finally
         End Try
@@ -789,7 +789,7 @@ Public Class GetSetDbData
 
             deleteTestWerte = gResult
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Löschen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_testwerte") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgDelete.Replace("#TabName", "tb_testwerte") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             deleteTestWerte = gResult
         Finally
         End Try
@@ -812,7 +812,7 @@ Public Class GetSetDbData
 
             deleteTest = gResult
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Löschen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_test") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgDelete.Replace("#TabName", "tb_test") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             deleteTest = gResult
         Finally
         End Try
@@ -844,7 +844,7 @@ Public Class GetSetDbData
 
             getIdAusbildung = vIDAusbildung
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_ausbildung") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgSelect.Replace("#TabName", "tb_ausbildung") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             getIdAusbildung = vIDAusbildung
         Finally
         End Try
@@ -870,7 +870,7 @@ Public Class GetSetDbData
 
             getIdDiagnose = vIDDiagnose
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_diagnose") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgSelect.Replace("#TabName", "tb_diagnose") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             getIdDiagnose = vIDDiagnose
         Finally
         End Try
@@ -899,7 +899,7 @@ Public Class GetSetDbData
 
             getIdPatient = vID
         Catch ex As Exception
-            MessageBox.Show(("Fehler beim Lesen in der Tabelle #TabName: " & vbNewLine).Replace("#TabName", "tb_Patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ErrMsgSelect.Replace("#TabName", "tb_Patient") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             getIdPatient = vID
         Finally
         End Try

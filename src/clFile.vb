@@ -76,18 +76,18 @@ Public Class clFile
                             ' Six tasks, each with a Zuege and a Fehler column. The time block
                             ' below has 6 × NZeiten_ExportCSVFile columns, e.g. 60 for a value of
                             ' 10.
-                            For i As Integer = 1 To 6
+                            For i As Integer = 1 To nAufgaben
                                 strb.Append("Zuege" & i.ToString & ";" & "Fehler" & i.ToString & ";")
                             Next i
 
-                            For i As Integer = 1 To 6
+                            For i As Integer = 1 To nAufgaben
                                 For j As Integer = 1 To NZeiten_ExportCSVFile
                                     strb.Append("Zeiten" & i.ToString & "-" & j.ToString & ";")
                                 Next j
                             Next i
 
                             If makeAuswertung Then
-                                For i As Integer = 1 To 6
+                                For i As Integer = 1 To nAufgaben
                                     strb.Append(
                                         "Q_RW_" & i.ToString & ";" & "Q_Z_" & i.ToString & ";" &
                                         "Q_PR_" & i.ToString & ";" & "Zeit_RW_" & i.ToString & ";" &
@@ -118,8 +118,8 @@ Public Class clFile
 
                                 ' Only finished tests get result columns. For any other status the
                                 ' row ends after Aufgabenserie.
-                                If vtest.Status = "Test abgeschlossen" Then
-                                    For i As Integer = 1 To 6
+                                If vtest.Status = Status_TestOk Then
+                                    For i As Integer = 1 To nAufgaben
                                         vTestwert = vtest.getTestWerte(i)
                                         ' Without a result (erg <> 1), the ZugZeiten text goes
                                         ' into the Zuege column and Fehler stays empty, so each
@@ -130,7 +130,7 @@ Public Class clFile
                                             strb.Append(vTestwert.ZugZeiten & ";" & ";")
                                         End If
                                     Next
-                                    For i As Integer = 1 To 6
+                                    For i As Integer = 1 To nAufgaben
                                         vTestwert = vtest.getTestWerte(i)
                                         ' The else branch writes ZugZeiten and then
                                         ' NZeiten_ExportCSVFile separators. That is the same
@@ -148,11 +148,11 @@ Public Class clFile
                                         End If
                                     Next
                                     If makeAuswertung Then
-                                        ' Norm scores are written only for ages up to 90. Older
-                                        ' patients' rows end after the time columns. The last
-                                        ' field has no trailing separator.
-                                        If vPatient.LebensAlterBeiTestDurchführung <= 90 Then
-                                            For i As Integer = 1 To 6
+                                        ' Norm scores are written only for ages up to
+                                        ' PatientMaxAlter. Older patients' rows end after the time
+                                        ' columns. The last field has no trailing separator.
+                                        If vPatient.LebensAlterBeiTestDurchführung <= PatientMaxAlter Then
+                                            For i As Integer = 1 To nAufgaben
                                                 vTestwert = vtest.getTestWerte(i)
                                                 strb.Append(vTestwert.AS_Q_String & ";" & vTestwert.Z_Q & ";" & vTestwert.PR_Q & ";" & vTestwert.AS_Zeit_String & ";" & vTestwert.Z_Zeit & ";" & vTestwert.PR_Zeit & ";")
                                             Next
@@ -166,10 +166,10 @@ Public Class clFile
                         Next
                         sw.Flush()
                         sw.Close()
-                        MessageBox.Show("Export in Datei erfolgreich: " & filename)
+                        MessageBox.Show(MsgExportErfolgreich & filename)
                     End If
                 Catch ex As Exception
-                    MessageBox.Show("Export in Datei fehlgeschlagen: " & ex.Message)
+                    MessageBox.Show(MsgExportFehlgeschlagen & ex.Message)
                 Finally
                     If Not sw Is Nothing Then
                         sw.Close()
@@ -220,7 +220,7 @@ Public Class clFile
                                 ' die Titelzeile
                                 testOK = testAltDatenFormat(linestr)
                                 If Not testOK Then
-                                    MessageBox.Show("Die Datei #FileName hat nicht das richtige Format oder ist fehlerhaft!".Replace("#FileName", filename))
+                                    MessageBox.Show(MsgImportDateiFehler.Replace("#FileName", filename))
                                     Exit While
                                 End If
 
@@ -274,7 +274,7 @@ Public Class clFile
                     fs.Dispose()
                 End If
 
-                MessageBox.Show("Import fehlgeschlagen: " & ex.Message)
+                MessageBox.Show(MsgImportFehlgeschlagen & ex.Message)
 
             End Try
         End If

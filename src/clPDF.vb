@@ -166,7 +166,7 @@ Public Class clPDF
                 ' X 40.
                 graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iTopDate, iTopHead, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
                 ' Druckdatum
-                pdfPageText = "Ausdruck vom: " & Now.ToString("dd.MM.yyyy")
+                pdfPageText = "Ausdruck vom: " & Now.ToString(strFormat_ddMMyyyy)
                 ' The print date comes from the local clock, with day and month in two digits and
                 ' the year in four.
                 graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iXDate, iTopHead, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
@@ -258,7 +258,7 @@ Public Class clPDF
                 iNumAbgebr = 0
                 ' There are always six task rows. getTestWerte is called with the 1-based task
                 ' number, and a task without values leaves its row showing only the number.
-                For iLoopIdx = 1 To 6
+                For iLoopIdx = 1 To nAufgaben
                     pdfPageText = iLoopIdx.ToString()
                     ' Task i goes to row i + 1 because row 1 holds the column headers: task 1 is
                     ' at Y 310 and task 6 at Y 435.
@@ -281,9 +281,9 @@ Public Class clPDF
                         ' This tests for the abort marker without regard to case, and each hit
                         ' counts one task in iNumAbgebr. The marker is then moved to the front so
                         ' it stays visible after the 70-character cut below.
-                        If pdfPageText.ToUpper().IndexOf("Aufgabe abgebrochen".ToUpper()) > -1 Then
+                        If pdfPageText.ToUpper().IndexOf(Status_AufgabeAbbruch.ToUpper()) > -1 Then
                             iNumAbgebr += 1
-                            pdfPageText = "Aufgabe abgebrochen - " & Replace(pdfPageText, "Aufgabe abgebrochen", "", Compare:=CompareMethod.Text).Trim()
+                            pdfPageText = Status_AufgabeAbbruch & " - " & Replace(pdfPageText, Status_AufgabeAbbruch, "", Compare:=CompareMethod.Text).Trim()
                         End If
                         ' A longer text keeps its first 69 characters plus "...", which makes 72
                         ' in all. A text of exactly 70 characters is printed unchanged.
@@ -322,11 +322,10 @@ Public Class clPDF
                     ' Status value, including other casing, gets the "abgebrochen" message instead
                     ' of scores. This check reads Status, not the TestStatus printed under
                     ' "Testatus:".
-                    If Test.Status = "Test abgeschlossen" Then
-                        ' The limit is inclusive: a person aged 90 at testing is scored, and 91
-                        ' gets the age message. The message in the else branch writes 90 on its
-                        ' own, so both places must change together.
-                        If Patient.LebensAlterBeiTestDurchführung <= 90 Then
+                    If Test.Status = Status_TestOk Then
+                        ' The limit is inclusive: a person aged PatientMaxAlter at testing is
+                        ' scored, and anyone older gets the age message.
+                        If Patient.LebensAlterBeiTestDurchführung <= PatientMaxAlter Then
                             ' Nur für Pat kleiner 91 Jahre, da sons keine Invalides output
                             graph.DrawLine(iLnSlim, iX_Comment, iTopEvalHead, pdfPage.Width.Point - 30, iTopEvalHead + iLineXSpace)
                             '------------------------------------------------------------
@@ -371,7 +370,7 @@ Public Class clPDF
                             ' Evaluation rows follow the same scheme as the results: task i is at
                             ' row i + 1, so task 1 is at Y 570 and task 6 at Y 695. The totals use
                             ' rows 8 and 9, at 720 and 745.
-                            For iTestValueIdx = 1 To 6
+                            For iTestValueIdx = 1 To nAufgaben
                                 pdfPageText = "Aufgabe " & iTestValueIdx.ToString()
                                 graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
 
@@ -463,15 +462,15 @@ Public Class clPDF
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
                             graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 9), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
 
-                            pdfPageText = "Planungskoeffizienten: Qualität = Optimale Zugzahl / Anzahl beötigter Züge. Zeit = Zeit bis zum ersten Zug * 100 / Gesamtzeit der Züge."
+                            pdfPageText = MsgLegende1
                             ' Footnotes are drawn only for scored tests. Each is a single line in
                             ' the 7-point font, and the rectangle width of 500 does not wrap it.
                             graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iTopComment, iPageNrY, iTopCommentHead, iTextHeight), XStringFormats.TopLeft)
-                            pdfPageText = "Wurden eine oder mehr Aufgaben nicht zu Ende geführt, dann wird nur die Anzahl der richtig gelösten Aufgaben ausgewertet."
+                            pdfPageText = MsgLegende2
                             graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iTopComment, iPageNrX, iTopCommentHead, iTextHeight), XStringFormats.TopLeft)
-                            pdfPageText = "¹: Achtung Grobnormen! Bitte Cut-Off-Werte verwenden."
+                            pdfPageText = MsgLegende3
                             graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iTopComment, iCutOfOffset, iTopCommentHead, iTextHeight), XStringFormats.TopLeft)
-                            pdfPageText = "²: Alters- und bildungskorrigierte Rohwerte."
+                            pdfPageText = MsgLegende4
                             graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iTopComment, iLeft, iTopCommentHead, iTextHeight), XStringFormats.TopLeft)
 
                         Else
@@ -483,7 +482,7 @@ Public Class clPDF
                             graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = "Der Patient ist älter als #PatientMaxAlter Jahre."
-                            pdfPageText = pdfPageText.Replace("#PatientMaxAlter", (90).ToString())
+                            pdfPageText = pdfPageText.Replace("#PatientMaxAlter", PatientMaxAlter.ToString())
                             graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
                             ' DrawString breaks no lines, so the second line is drawn on its own.
                             graph.DrawString("Eine Auswertung wird nicht erstellt.", iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1) + iTextHeight, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
@@ -496,7 +495,7 @@ Public Class clPDF
                         pdfPageText = "Auswertung"
                         graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
 
-                        pdfPageText = "Der Test wurde abgebrochen. Ein Auswertung wird nicht erstellt."
+                        pdfPageText = MsgTestAbruch
                         graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
                     End If
                 End If '.... Auswertung
@@ -516,7 +515,7 @@ Public Class clPDF
             Catch ex As Exception
                 ' Only errors from saving or opening land here. Errors while drawing the pages
                 ' above are not caught in this method.
-                MessageBox.Show("Fehler bei der Erstellung des Ergebnis-PDFs: " & vbCrLf & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(ErrMsgPDF & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
 
         End If

@@ -192,7 +192,7 @@ Public Class clSpielFlaeche
                                 vNError = vNError + 1
                                 CType(frm, frmTOL).ShowLabelErg(4, vNError.ToString, True)
                                 'Wenn Zug nicht erfolgen konnte, dann Nachricht ausgeben
-                                CType(frm, frmTOL).ShowLabelMeldung("lblM1", "Dieser Zug ist nicht möglich.", True)
+                                CType(frm, frmTOL).ShowLabelMeldung("lblM1", lblM1TextErr3, True)
                             End If
                             ' The goal check runs after every move attempt, including one that was
                             ' rejected and only counted as an error.
@@ -213,30 +213,30 @@ Public Class clSpielFlaeche
                                 ' shows no message.
                                 If vNMove = vAufgabe.zuege Then
                                     CType(frm, frmTOL).ShowLabelMeldung("lblM1", _
-                                                                        "Sie haben die #nte. Aufgabe mit der minimalen Anzahl von #zuege Zügen richtig gelöst!". _
+                                                                        lblM1Text. _
                                                                         Replace("#nte", vAktuelleAuNr.ToString). _
                                                                         Replace("#zuege", vNMove.ToString), True)
                                 ElseIf vNMove = vAufgabe.zuege + 1 Then
                                     CType(frm, frmTOL).ShowLabelMeldung("lblM1", _
-                                                                        "Achtung: Sie haben für die #nte. Aufgabe einen Zug zuviel benötigt.". _
+                                                                        lblM1TextErr1. _
                                                                         Replace("#nte", vAktuelleAuNr.ToString), True)
                                     ' The planning hint is shown only for task numbers below 8.
                                     If vAktuelleAuNr < 8 Then
-                                        CType(frm, frmTOL).ShowLabelMeldung("lblM2", "Bitte versuchen Sie bei der nächsten Aufgabe so wenig Züge wie möglich zu machen, indem Sie zuerst im Kopf vorausplanen!", True)
+                                        CType(frm, frmTOL).ShowLabelMeldung("lblM2", lblM2Text, True)
                                     End If
                                 ElseIf vNMove > vAufgabe.zuege + 1 Then
                                     CType(frm, frmTOL).ShowLabelMeldung("lblM1", _
-                                                                        "Achtung: Sie haben für die #nte. Aufgabe #zuege Züge zuviel benötigt.". _
+                                                                        lblM1TextErr2. _
                                                                         Replace("#nte", vAktuelleAuNr.ToString). _
                                                                         Replace("#zuege", (Me.vNMove - Me.vAufgabe.zuege).ToString), True)
                                     If vAktuelleAuNr < 8 Then
-                                        CType(frm, frmTOL).ShowLabelMeldung("lblM2", "Bitte versuchen Sie bei der nächsten Aufgabe so wenig Züge wie möglich zu machen, indem Sie zuerst im Kopf vorausplanen!", True)
+                                        CType(frm, frmTOL).ShowLabelMeldung("lblM2", lblM2Text, True)
                                     End If
                                 End If
                                 ' After task number 2 the participant is told that the real test
                                 ' tasks follow.
                                 If vAktuelleAuNr = 2 Then
-                                    CType(frm, frmTOL).ShowLabelMeldung("lblM3", "Jetzt folgen die richtigen Testaufgaben !!", True)
+                                    CType(frm, frmTOL).ShowLabelMeldung("lblM3", lblM3Text, True)
                                 End If
                                 frmTOL.btnWeiter.Enabled = True
                             End If

@@ -380,9 +380,9 @@ Public Class clTest
                 ' Any task with erg 0, meaning not solved, is reported as aborted. Because the
                 ' ZugZeiten setter appends, the IndexOf check stops repeated calls from adding the
                 ' marker again.
-                If myTestWerte.erg = 0 And myTestWerte.ZugZeiten.IndexOf("Aufgabe abgebrochen") < 0 Then
+                If myTestWerte.erg = 0 And myTestWerte.ZugZeiten.IndexOf(Status_AufgabeAbbruch) < 0 Then
                     'Wenn die Aufgabe abgebrochen wurde, darf der Text nicht überschrieben werden
-                    myTestWerte.ZugZeiten = "Aufgabe abgebrochen"
+                    myTestWerte.ZugZeiten = Status_AufgabeAbbruch
                 End If
                 Exit For
             End If
@@ -390,7 +390,7 @@ Public Class clTest
         If myTestWerte Is Nothing Then
             myTestWerte = New clTestWerte(au_nr, 0, 0, 0, 0)
             myTestWerte.isAufgabeGeloest = False
-            myTestWerte.ZugZeiten = "Aufgabe abgebrochen"
+            myTestWerte.ZugZeiten = Status_AufgabeAbbruch
 
         End If
         Return myTestWerte

@@ -67,12 +67,9 @@ Public Class frmAltDatenListe
             '------------------------------------------------------------------------
             'Einstellung der TextBox Anweisungen für das Importieren 
             If isOldVersion Then
-                txtbx_ImportAnweisung.Text = "Aktivieren Sie die Checkbox bei den Datensätzen die Sie importieren wollen."
+                txtbx_ImportAnweisung.Text = strImportAnweisung_NewVersion
             Else
-                txtbx_ImportAnweisung.Text = "Aktivieren Sie die Checkbox bei den Datensätzen die Sie importieren wollen." + vbCrLf + vbCrLf &
-                                             "Vor dem Import müssen die Datensätze wie folgt bearbeitet werden: " + vbCrLf &
-                                             "1. Ersetzen Sie in der Spalte - Alter / Geburtsdatum - das Lebensalter durch das Geburtsdatum im Format tt.mm.jjjj" + vbCrLf &
-                                             "2. Ergänzen Sie in der Spalte - Dauer - die Länge der schulischen und beruflichen Ausbildung in ganzen Jahren."
+                txtbx_ImportAnweisung.Text = strImportAnweisung_OldVersion
             End If
             '-------------------------------------------------------------------------
 
@@ -138,7 +135,7 @@ Public Class frmAltDatenListe
 
         ' In the demo build nothing is imported and the dialog stays open.
         If isDemoVersion Then
-            dummy = MessageBox.Show("Achtung: Demo-Version!" + vbCrLf + "Das Importieren von Patientendaten ist nicht möglich.", "Mitteilung", MessageBoxButtons.OKCancel)
+            dummy = MessageBox.Show(MSGAltDatenDemoversion, "Mitteilung", MessageBoxButtons.OKCancel)
 
         Else
 
@@ -177,7 +174,7 @@ Public Class frmAltDatenListe
             '--------------------------------------------------------------------
 
             If blnFieldsError Then
-                dummy = MessageBox.Show("Bitte korrigieren Sie die Werte in den rot hinterlegten Zellen.", "Mitteilung", MessageBoxButtons.OKCancel)
+                dummy = MessageBox.Show(MsgImportAnweisungDatensaetze, "Mitteilung", MessageBoxButtons.OKCancel)
             Else
                 For zeile As Integer = 0 To dtgrdvwAltDatenLst.Rows.Count - 1
                     If dtgrdvwAltDatenLst.Rows(zeile).Cells(ColIndexImport).Value = True Then
@@ -217,7 +214,7 @@ Public Class frmAltDatenListe
                         vPatient.Set_EndZeitpunkt(vTestDatum)
 
                         ' Six tasks numbered 1 to 6, with vNMin running from 3 to 8.
-                        For AuNr As Integer = 0 To (5)
+                        For AuNr As Integer = 0 To nAufgaben - 1
                             vAuNr = AuNr + 1
                             vNMin = AuNr + 3
 
@@ -249,7 +246,7 @@ Public Class frmAltDatenListe
 
                                         ' The abort marker marks the task as not completed. It and
                                         ' an empty string both end the move times for that task.
-                                        If vZugZeit.IndexOf("Aufgabe abgebrochen") > -1 Then
+                                        If vZugZeit.IndexOf(Status_AufgabeAbbruch) > -1 Then
                                             vAuIsOk = False
                                             Exit For
                                         ElseIf vZugZeit = "" Then
@@ -281,12 +278,12 @@ Public Class frmAltDatenListe
 
                 Next
                 If ImportRows > 0 Or ImportErrors > 0 Then
-                    dummy = MessageBox.Show("Es wurden #ImportRows Datensätze importiert. Es sind #ImportErrors Fehler aufgetreten".Replace("#ImportRows", ImportRows.ToString).Replace("#ImportErrors", ImportErrors.ToString), "Mitteilung", MessageBoxButtons.OK)
+                    dummy = MessageBox.Show(MsgImportErfolgreich.Replace("#ImportRows", ImportRows.ToString).Replace("#ImportErrors", ImportErrors.ToString), "Mitteilung", MessageBoxButtons.OK)
                     ' Setting DialogResult on the modal form closes it. If no row was ticked, the
                     ' dialog stays open.
                     Me.DialogResult = DialogResult.OK
                 Else
-                    dummy = MessageBox.Show("Es wurden keine Datensätze zum importieren markiert.", "Mitteilung", MessageBoxButtons.OKCancel)
+                    dummy = MessageBox.Show(MsgImportKeineDatensaetze, "Mitteilung", MessageBoxButtons.OKCancel)
                 End If
             End If
         End If

@@ -81,7 +81,7 @@ Public Class frmAufgaben
             End If
         Next
         Dim testlabel As New Label
-        testlabel.Text = "Alle Testaufgaben im Überblick"
+        testlabel.Text = lblAgM1Text
         testlabel.AutoSize = True
         testlabel.Location = New Point(vSFleft + vWidth * 5, vtop * 1)
         testlabel.Font = vFontBig
@@ -89,7 +89,7 @@ Public Class frmAufgaben
 
         Dim testlabel2 As New Label
         ' This text is only true while vNUeb is 2.
-        testlabel2.Text = "Die Aufgaben 1 und 2 sind Übungsaufgaben"
+        testlabel2.Text = lblAgM2Text
         testlabel2.AutoSize = True
         testlabel2.Location = New Point(vSFleft + vWidth * 5, vtop * 3)
         testlabel2.Font = vFontSmall
@@ -110,7 +110,7 @@ Public Class frmAufgaben
             Dim txtLabel As New Label
             ' With vAktuelleAuNr 5, vNUeb 2 and 4 moves this reads "Aufgabe 3A und 3B sind
             ' 4-Zug-Aufgaben".
-            txtLabel.Text = "Aufgabe #aunrA und #aunrB sind #nzug-Zug-Aufgaben".Replace("#aunr", (vAktuelleAuNr - vNUeb).ToString).Replace("#nzug", Aufgabe.zuege.ToString)
+            txtLabel.Text = lblAgM3Text.Replace("#aunr", (vAktuelleAuNr - vNUeb).ToString).Replace("#nzug", Aufgabe.zuege.ToString)
             txtLabel.AutoSize = True
             txtLabel.Location = New Point(CInt(vZFleft + vWidth * 6.5), vtop * (aunr * 2 - 1))
             txtLabel.Font = vFontSmall

@@ -145,7 +145,7 @@ Public Class frmErgebnis
 
             Dim vMsgboxResult As DialogResult
             ' One confirmation covers every selected row.
-            vMsgboxResult = MessageBox.Show("Achtung: Wollen Sie diesen Test und seine Ergebnisse löschen?", "Mitteilung", MessageBoxButtons.OKCancel)
+            vMsgboxResult = MessageBox.Show(MsgFrageTestLoeschen, "Mitteilung", MessageBoxButtons.OKCancel)
             If (vMsgboxResult = DialogResult.OK) Then
                 Dim strDatum As String, strSerie As String, strStatus As String, strState As String
 
@@ -175,7 +175,7 @@ Public Class frmErgebnis
         Else
             'Nachricht
             Dim vMsgboxResult As DialogResult
-            vMsgboxResult = MessageBox.Show("Kein Testergebnis zum Löschen ausgewählt bzw. vorhanden.", "Mitteilung", MessageBoxButtons.OK)
+            vMsgboxResult = MessageBox.Show(MsgFrageTestLoeschenNichtGewaehlt, "Mitteilung", MessageBoxButtons.OK)
         End If
     End Sub
 

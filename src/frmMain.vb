@@ -45,9 +45,9 @@ Public Class frmMain
             End If
 
             If mGlobal.makeAuswertung = True Then
-                mGlobal.NZeiten_ExportCSVFile = 20
+                mGlobal.NZeiten_ExportCSVFile = mGlobal.NZeiten_ExportCSVFile_V31
             Else
-                mGlobal.NZeiten_ExportCSVFile = 10
+                mGlobal.NZeiten_ExportCSVFile = mGlobal.NZeiten_ExportCSVFile_V32
             End If
 
             ' Bild setzen
@@ -62,7 +62,7 @@ Public Class frmMain
             End If
 
         Catch ex As Exception
-            MessageBox.Show("Fehler beim Initialisieren der Anwendung: " & vbNewLine & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(MsgInitialisierungsFehler & vbNewLine & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
         End Try
     End Sub
@@ -106,7 +106,7 @@ Public Class frmMain
                 End If
             End If
         Else
-            Dim dr As DialogResult = MessageBox.Show("Bitte wählen Sie zuerst einen Patienten," & vbNewLine & "oder erlauben Sie die Testdurchführung ohne Patienten.", "Mitteilung", MessageBoxButtons.OK)
+            Dim dr As DialogResult = MessageBox.Show(MsgFragePatientWaehlen, "Mitteilung", MessageBoxButtons.OK)
             Return
         End If
 

@@ -98,7 +98,7 @@ Public Class frmPatDaten
             End Try
         End If
         'Testzeitpunkt einsetzen
-        lblDatumZeit.Text = Date.Now.ToString("dd.MM.yyyy HH:mm")
+        lblDatumZeit.Text = Date.Now.ToString(strFormat_ddMMyyyy_HHmm)
         'Startaufgabenserie für Eingangstest wählen
         grpbxAufgabenserie.Enabled = True
         grpbxZeitpunkt.Enabled = True
@@ -112,16 +112,14 @@ Public Class frmPatDaten
         If Not (txtbxGeburtsDatum.Text = "") Then
             'Eingabe prüfen
             If Not (isDate(txtbxGeburtsDatum.Text)) Then
-                MessageBox.Show("Bitte geben Sie das Datum in der Form tt.mm.jjjj ein.", "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(MSGPatientDatumFormat, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtbxGeburtsDatum.Focus()
-            ElseIf ExactAge(txtbxGeburtsDatum.Text) > 90 Then
+            ElseIf ExactAge(txtbxGeburtsDatum.Text) > PatientMaxAlter Then
                 If makeAuswertung Then
-                    ' The placeholder gets the same 90 as the check above, so both must change
-                    ' together.
-                    MessageBox.Show(("Der Patient ist älter als #PatientMaxAlter Jahre. " & vbNewLine & "Eine Auswertung wird nicht erstellt.").Replace("#PatientMaxAlter", CStr(90)), "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(MSGPatientAlterIstGroesserAlsMaxAlter.Replace("#PatientMaxAlter", CStr(PatientMaxAlter)), "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
-            ElseIf ExactAge(txtbxGeburtsDatum.Text) < 1 Then
-                MessageBox.Show("Das eingegebene Geburtsdatum liegt nicht weit genug in der Vergangenheit " & vbNewLine & "oder liegt in der Zukunft.", "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ElseIf ExactAge(txtbxGeburtsDatum.Text) < PatientMinAlter Then
+                MessageBox.Show(MSGPatientAlterIstInDerZukunft, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtbxGeburtsDatum.Focus()
             End If
         End If
@@ -131,10 +129,10 @@ Public Class frmPatDaten
         If Not (txtbxAusbildungsJahre.Text = "") Then
             'Eingabe prüfen
             If Not (IsNumeric(txtbxAusbildungsJahre.Text)) Then
-                MessageBox.Show("Bitte geben Sie die Gesamtdauer der schulischen und beruflichen Ausbildung in Jahren an.", "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(MSGPatientGesamtDauerAusbildung, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtbxAusbildungsJahre.Focus()
             ElseIf CInt(txtbxAusbildungsJahre.Text) <= 0 Then
-                MessageBox.Show("Bitte geben Sie eine Zahl größer als 0 ein.", "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(MSGPatientGesamtDauerAusbildungZuKlein, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtbxAusbildungsJahre.Focus()
             End If
         End If
@@ -153,8 +151,7 @@ Public Class frmPatDaten
             ' checked.
             If ((txtbxName.Text = "") Or (txtbxVorname.Text = "") Or (txtbxGeburtsDatum.Text = "") _
                  Or (makeAuswertung And txtbxAusbildungsJahre.Text = "")) Then
-                MessageBox.Show("Bitte füllen Sie alle Felder aus, oder laden " & vbNewLine & _
-                    "Sie einen bereits vorhandenen Patienten.", "Patientendaten", MessageBoxButtons.OK)
+                MessageBox.Show(MSGPatientAlleFelderAusfuellenOderPatientLaden, "Patientendaten", MessageBoxButtons.OK)
                 txtbxName.Focus()
             Else
                 ' The stored test time is taken at this click, not the time shown in lblDatumZeit
@@ -180,9 +177,9 @@ Public Class frmPatDaten
                     serie = "B"
                 End If
                 If rdbtnVerlauf.Checked = True Then
-                    testtyp = "Verlaufssuntersuchung"
+                    testtyp = TestStatus_Verlauf
                 Else
-                    testtyp = "Eingangsuntersuchung"
+                    testtyp = TestStatus_Eingang
                 End If
 
                 ' Patient erstellen
@@ -197,8 +194,7 @@ Public Class frmPatDaten
                     Patient.AusbildungsJahre <> Ausbildungsjahre Or
                     Patient.Id_Ausbildung <> ausb Or
                     Patient.Id_Diagnose <> diag Then
-                    Dim dr As DialogResult = MessageBox.Show("Sie haben Änderungen an den Patientendaten vorgenommen." _
-                                                              & vbNewLine & "Wollen Sie diese Änderungen speichern?", _
+                    Dim dr As DialogResult = MessageBox.Show(MSGPatientAenderungPatientenDatenSpeichern, _
                                                               "Änderungen speichern?", MessageBoxButtons.YesNo)
                     If dr = Windows.Forms.DialogResult.Yes Then
                         Patient.Name = txtbxName.Text
@@ -222,8 +218,7 @@ Public Class frmPatDaten
                 End If
             End If
         Else
-            MessageBox.Show("Achtung: Demo-Version!" & vbNewLine & _
-           "Das Speichern von Patientendaten ist nicht möglich.", "Patientendaten", MessageBoxButtons.OK)
+            MessageBox.Show(MSGPatientDemoversion, "Patientendaten", MessageBoxButtons.OK)
         End If
     End Sub
 

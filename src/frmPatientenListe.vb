@@ -68,7 +68,7 @@ Public Class frmPatientenListe
             Name = vDataGridViewRow.Cells("Name").Value.ToString
             Vorname = vDataGridViewRow.Cells("Vorname").Value.ToString
             Geschlecht = vDataGridViewRow.Cells("Geschlecht").Value.ToString
-            Geburtsdatum = Microsoft.VisualBasic.Format(vDataGridViewRow.Cells("GeburtsDatum").Value, "dd.MM.yyyy")
+            Geburtsdatum = Microsoft.VisualBasic.Format(vDataGridViewRow.Cells("GeburtsDatum").Value, strFormat_ddMMyyyy)
 
             AusbildungsJahre = vDataGridViewRow.Cells("AusbildungsJahre").Value.ToString
             Timestamp = vDataGridViewRow.Cells("AnlegeZeitpunkt").Value.ToString
@@ -93,7 +93,7 @@ Public Class frmPatientenListe
 
         If dtgrdvwPatLst.SelectedRows.Count > 0 Then
 
-            vDialogResult = MessageBox.Show("Achtung: Wollen Sie den Patienten und seine Testergebnisse löschen?", "Mitteilung", MessageBoxButtons.OKCancel)
+            vDialogResult = MessageBox.Show(MsgFragePatientLoeschen, "Mitteilung", MessageBoxButtons.OKCancel)
 
             If vDialogResult = System.Windows.Forms.DialogResult.OK Then
 
@@ -117,7 +117,7 @@ Public Class frmPatientenListe
 
         Else
 
-            vDialogResult = MessageBox.Show("Kein Patient zum Löschen ausgewählt bzw. vorhanden.", "Mitteilung", MessageBoxButtons.OK)
+            vDialogResult = MessageBox.Show(MsgFragePatientLoeschenNichtGewaehlt, "Mitteilung", MessageBoxButtons.OK)
 
         End If
 
@@ -127,7 +127,7 @@ Public Class frmPatientenListe
 
         Dim vDialogResult As DialogResult
 
-        vDialogResult = MessageBox.Show("Wollen Sie Patienten und Testergebnisse anderer Planungstestinstallationen importieren?", "Mitteilung", MessageBoxButtons.OKCancel)
+        vDialogResult = MessageBox.Show(MsgFrageImportTestDaten, "Mitteilung", MessageBoxButtons.OKCancel)
 
         If vDialogResult = System.Windows.Forms.DialogResult.OK Then
 

@@ -161,14 +161,14 @@ Partial Public Class frmTOL
         ' last task, ExitSpielflaeche has already recorded completion, so the button (now "OK")
         ' closes without asking.
         If vAktuelleAuNr <= vAufgaben.AnzahlAufgaben(vAufgabenSerie) Then
-            vDialogResult = MessageBox.Show("Wollen Sie die Ausführung des Tests abbrechen?", "Mitteilung", MessageBoxButtons.YesNo)
+            vDialogResult = MessageBox.Show(MsgFrageTestAbbruchOK, "Mitteilung", MessageBoxButtons.YesNo)
 
             If vDialogResult = System.Windows.Forms.DialogResult.Yes Then
                 ' Without tasks no boards were made.
                 vZielflaeche?.destroy()
                 vSpielflaeche?.destroy()
 
-                Patient.Set_Status("Test abgebrochen")
+                Patient.Set_Status(Status_TestAbbruch)
 
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Close()
@@ -200,9 +200,9 @@ Partial Public Class frmTOL
         ' Hide all result and message labels first, then show only lblM1.
         ShowLabelErg(False)
         ShowLabelMeldung(False)
-        ShowLabelMeldung("lblM1", "Der Test ist beendet !!")
+        ShowLabelMeldung("lblM1", lblM1TextEnde)
 
-        Patient.Set_Status("Test abgeschlossen")
+        Patient.Set_Status(Status_TestOk)
 
     End Sub
 

@@ -486,9 +486,9 @@ Module mGlobal
     Public Const NZeiten_ExportCSVFile_V31 As Integer = 20
     Public Const NZeiten_ExportCSVFile_V32 As Integer = 10
     ''' <summary>
-    ''' Starts at the V31 count of 20. Being a variable, it can be switched to the V32 count of 10.
+    ''' Starts at the V31 count. Being a variable, it can be switched to the V32 count.
     ''' </summary>
-    Public NZeiten_ExportCSVFile As Integer = 20
+    Public NZeiten_ExportCSVFile As Integer = NZeiten_ExportCSVFile_V31
 
     ''' <summary>
     ''' Example: an optimum of 4 moves solved in 5 gives a quality of 4 / 5 = 0.8. A first move
