@@ -197,7 +197,7 @@ Public Class clFile
         Dim indLine As Integer = 0
         Dim testOK As Boolean = False
         Dim returnAL As New ArrayList
-        Dim indSemilolon, lineL As Integer
+        Dim indSemicolon, lineL As Integer
 
         openDlg.Filter = "Txt-Datei|*.txt"
         openDlg.Title = "Altdaten importieren"
@@ -245,10 +245,10 @@ Public Class clFile
                                 ' place, e.g. "3;Muster;..." becomes "False;Muster;...". With no
                                 ' ";" in the line the index is -1, and the whole line is kept
                                 ' behind "False;".
-                                indSemilolon = linestr.IndexOf(";")
+                                indSemicolon = linestr.IndexOf(";")
                                 lineL = linestr.Length
 
-                                linestr = linestr.Substring(indSemilolon + 1, lineL - indSemilolon - 1)
+                                linestr = linestr.Substring(indSemicolon + 1, lineL - indSemicolon - 1)
                                 linestr = "False;" & linestr
                                 If Not isNewVersion Then
                                     ' In older rows the Untersuchung value follows Bildung

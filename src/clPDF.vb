@@ -23,7 +23,7 @@ Public Class clPDF
             ' All coordinates are in points from the top-left corner of the page, with Y growing
             ' downward.
             Dim iTopHead As Int32 = 40
-            Dim iTopDate As Int32 = 40
+            Dim iX_Head As Int32 = 40
             Dim iXDate As Int32 = 410
             Dim iTopTestStatus As Int32 = 70
             Dim iTopPatientData As Int32 = 80
@@ -42,7 +42,6 @@ Public Class clPDF
             Dim iX_StepsNre As Int32 = 100
             Dim iX_FehlerNre As Int32 = 150
             Dim iX_ComplZeitAnfang As Int32 = 210
-            Dim iX_ResultLeft As Int32 = 40
             ' The evaluation block starts at 510, below the "Ges:" results row at Y 460.
             Dim iTopEvalHead As Int32 = 510
             Dim iTopEvaluation As Int32 = 520
@@ -56,34 +55,24 @@ Public Class clPDF
             Dim iX_EvalROW7 As Int32 = 420
             Dim iX_EvalROW8 As Int32 = 470
             Dim iX_EvalROW9 As Int32 = 510
-            Dim iTopComment As Int32 = 40
-            Dim iTopCommentHead As Int32 = 500
+            Dim iX_Legende As Int32 = 40
+            Dim iLegendeWidth As Int32 = 500
             Dim iX_Comment As Int32 = 30
-            Dim iTopRecomm As Int32 = 40
-            Dim iX_ExplAsWert As Int32 = 100
-            Dim iRecExplOffset As Int32 = 25
-            Dim iX_ExplZWert As Int32 = 300
-            Dim iX_ExplPRWert As Int32 = 400
-            Dim iX_Potenz As Int32 = 500
-            Dim iTextHeightSm As Int32 = 10
+            Dim iX_GesStart As Int32 = 40
+            Dim iColWidth As Int32 = 25
             Dim iTextHeight As Int32 = 15
-            Dim iTextHeightL As Int32 = 20
 
             Dim iLineXSpace As Int32 = 1
             Dim iLineYSpace As Int32 = 2
             Dim iFirstPatient As Int32 = 0
 
             Dim iFontHead As XFont
-            Dim iFontBodyR As XFont
-            Dim iFontBodyBSm As XFont
             Dim iFontBodyRSm As XFont
             Dim iFontSm As XFont
 
             Dim graph As XGraphics
             Dim iRightEdge As Int32
-            Dim iCommentWidth As Int32
             Dim iX_GesEnd As Int32
-            Dim pdfPageInnerWidth As Int32
 
             Dim pdfPage As PdfPage
             Dim pdfPageWidth As Int32
@@ -95,12 +84,12 @@ Public Class clPDF
             Dim iTextWidth As Int32
             Dim Patient As clPatient
 
-            Dim iPageNrX As Int32
-            Dim iPageNrY As Int32
-            Dim iCutOfOffset As Int32
+            Dim iTopLegende2 As Int32
+            Dim iTopLegende1 As Int32
+            Dim iTopLegende3 As Int32
 
             Dim pdfPageText As String
-            Dim iLeft As Int32
+            Dim iTopLegende4 As Int32
             Dim Test As clTest
             Dim pTestwerte As clTestWerte
             Dim iTestValueIdx As Int32
@@ -123,12 +112,11 @@ Public Class clPDF
                 ' These four values are the Y positions of the four footnote lines. They are 10
                 ' points apart and counted up from the page bottom. On a page 842 points high they
                 ' land at 792, 802, 812 and 822, below the evaluation table, which ends at 758.
-                iPageNrY = pdfPageHeight - 50
-                iPageNrX = pdfPageHeight - 40
-                iCutOfOffset = pdfPageHeight - 30
-                iLeft = pdfPageHeight - 20
+                iTopLegende1 = pdfPageHeight - 50
+                iTopLegende2 = pdfPageHeight - 40
+                iTopLegende3 = pdfPageHeight - 30
+                iTopLegende4 = pdfPageHeight - 20
 
-                pdfPageInnerWidth = pdfPageWidth - (2 * iX_Comment)
                 ' The short separator above the "Ges:" row ends at X 180. That is just past the
                 ' error column's right edge at 175, so it underlines the number columns only.
                 iX_GesEnd = 180
@@ -136,15 +124,12 @@ Public Class clPDF
                 ' The evaluation table lines end 50 points inside the right page edge, while the
                 ' section lines reach to 30 points from it.
                 iRightEdge = pdfPageWidth - 50
-                iCommentWidth = 200
 
                 ' Create an XGraphics object for drawing text...
                 graph = XGraphics.FromPdfPage(pdfPage)
 
                 ' Various XFont objects we'll be using...
                 iFontHead = New XFont("Verdana", 12, XFontStyle.Bold)
-                iFontBodyR = New XFont("Verdana", 12, XFontStyle.Regular)
-                iFontBodyBSm = New XFont("Verdana", 10, XFontStyle.Bold)
                 iFontBodyRSm = New XFont("Verdana", 10, XFontStyle.Regular)
                 iFontSm = New XFont("Verdana", 7, XFontStyle.Regular)
 
@@ -164,70 +149,70 @@ Public Class clPDF
                 ' The XRect only places the text by its top-left corner. DrawString does not wrap
                 ' here, so a label longer than the 25-point width simply runs on to the right from
                 ' X 40.
-                graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iTopDate, iTopHead, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_Head, iTopHead, iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' Druckdatum
                 pdfPageText = "Ausdruck vom: " & Now.ToString(strFormat_ddMMyyyy)
                 ' The print date comes from the local clock, with day and month in two digits and
                 ' the year in four.
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iXDate, iTopHead, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iXDate, iTopHead, iColWidth, iTextHeight), XStringFormats.TopLeft)
                 graph.DrawLine(iLnBold, iX_Comment, iTopTestStatus, pdfPage.Width.Point - 30, iTopTestStatus + iLineYSpace)
 
 
                 ' PATIENT
                 pdfPageText = "Proband"
-                graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData, iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' Patientenname
                 pdfPageText = "Name:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Patient.Name
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' Patientendiagnose
                 pdfPageText = "Diagnose:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Patient.Diagnose
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 'Patientenvorname
                 pdfPageText = "Vorname:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 2), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 2), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Patient.Vorname
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 2), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 2), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 'Teststatus
                 pdfPageText = "Testatus:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 2), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 2), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Test.TestStatus
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 2), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 2), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' Patientengeschlecht
                 pdfPageText = "Geschlecht:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 3), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 3), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Patient.Geschlecht
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 3), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 3), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' Aufgabenserie
                 pdfPageText = "Aufgabenserie:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 3), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 3), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Test.AufgabenSerie
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 3), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 3), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' Patientengeburtsdatum
                 pdfPageText = "Geburtsdatum:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 4), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 4), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Patient.Geburtsdatum
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 4), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 4), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 'Testdatum
                 pdfPageText = "Datum:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 4), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 4), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' The day and time of the test are joined by one space.
                 pdfPageText = Test.TestDatumTag & " " & Test.TestDatumZeit
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 4), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 4), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                 ' Ausbildungsdauer
                 pdfPageText = "Ausbildungsdauer:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 5), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX1, iTopPatientData + (iPatientDataOffset * 5), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Patient.AusbildungsJahreStr & " Jahre"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 5), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX2, iTopPatientData + (iPatientDataOffset * 5), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 'Status
                 pdfPageText = "Status:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 5), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX3, iTopPatientData + (iPatientDataOffset * 5), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 pdfPageText = Test.Status
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 5), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iPatientDataX4, iTopPatientData + (iPatientDataOffset * 5), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 '===============================================================================================================================
                 '                ERGEBNISSE
                 '===============================================================================================================================
@@ -235,24 +220,24 @@ Public Class clPDF
                 '------------------------------------------------------------
                 'Ergebnisse
                 pdfPageText = "Ergebnisse"
-                graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_AufgabeNr, iTopResultHead, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_AufgabeNr, iTopResultHead, iColWidth, iTextHeight), XStringFormats.TopLeft)
                 'Nr  
                 pdfPageText = "Nr"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_AufgabeNr, iTopResultHead + (iTestResultOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_AufgabeNr, iTopResultHead + (iTestResultOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' Züge
                 pdfPageText = "Züge"
                 iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
                 ' This right-aligns the label to the column: its right edge lands at iX_StepsNre +
                 ' 25 = 125 points, so a label 22 points wide starts at X 103. Every value below
                 ' uses the same formula so that all entries line up on that edge.
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_StepsNre + iRecExplOffset - iTextWidth, iTopResultHead + (iTestResultOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_StepsNre + iColWidth - iTextWidth, iTopResultHead + (iTestResultOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 'Fehler
                 pdfPageText = "Fehler"
                 iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_FehlerNre + iRecExplOffset - iTextWidth, iTopResultHead + (iTestResultOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_FehlerNre + iColWidth - iTextWidth, iTopResultHead + (iTestResultOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                 ' Zeitstrahl-Daten
                 pdfPageText = "Zeiten"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_ComplZeitAnfang, iTopResultHead + (iTestResultOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_ComplZeitAnfang, iTopResultHead + (iTestResultOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                 ' Aufgaben 1 ... 6
                 iNumAbgebr = 0
@@ -262,7 +247,7 @@ Public Class clPDF
                     pdfPageText = iLoopIdx.ToString()
                     ' Task i goes to row i + 1 because row 1 holds the column headers: task 1 is
                     ' at Y 310 and task 6 at Y 435.
-                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_AufgabeNr, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_AufgabeNr, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                     pTestwerte = Test.getTestWerte(iLoopIdx)
                     If Not pTestwerte Is Nothing Then
@@ -271,11 +256,11 @@ Public Class clPDF
                         ' order as NMinGes / NErgGes in the total row.
                         pdfPageText = (iLoopIdx + 2).ToString & " / " & pTestwerte.N_Erg.ToString()
                         iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                        graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_StepsNre) + iRecExplOffset - iTextWidth, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                        graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_StepsNre) + iColWidth - iTextWidth, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                         pdfPageText = pTestwerte.N_F1.ToString()
                         iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                        graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_FehlerNre) + iRecExplOffset - iTextWidth, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                        graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_FehlerNre) + iColWidth - iTextWidth, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                         pdfPageText = pTestwerte.ZugZeiten
                         ' This tests for the abort marker without regard to case, and each hit
@@ -290,7 +275,7 @@ Public Class clPDF
                         If pdfPageText.Length > 70 Then
                             pdfPageText = pdfPageText.Substring(0, 69) & "..."
                         End If
-                        graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_ComplZeitAnfang, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                        graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_ComplZeitAnfang, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                     End If
 
@@ -298,21 +283,21 @@ Public Class clPDF
                 Next
                 '------------------------------------------------------------
                 ' Gesamttest
-                graph.DrawLine(iLnSlim, iTopRecomm, iTopResultHead + Math.Round(iTestResultOffset * 7.75), iX_GesEnd, iTopResultHead + Math.Round(iTestResultOffset * 7.75) + iLineXSpace)
+                graph.DrawLine(iLnSlim, iX_GesStart, iTopResultHead + Math.Round(iTestResultOffset * 7.75), iX_GesEnd, iTopResultHead + Math.Round(iTestResultOffset * 7.75) + iLineXSpace)
 
                 ' The separator drawn above sits at 260 + Round(25 * 7.75) = 260 + 194 = 454. That
                 ' is between task 6 at Y 435 and this total row at row 8, Y 460.
                 pdfPageText = "Ges:"
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_AufgabeNr, iTopResultHead + (iTestResultOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_AufgabeNr, iTopResultHead + (iTestResultOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                 ' & converts both totals to text before they are joined.
                 pdfPageText = Test.NMinGes & " / " & Test.NErgGes
                 iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_StepsNre) + iRecExplOffset - iTextWidth, iTopResultHead + (iTestResultOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_StepsNre) + iColWidth - iTextWidth, iTopResultHead + (iTestResultOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                 pdfPageText = Test.NFehlerGes
                 iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_FehlerNre) + iRecExplOffset - iTextWidth, iTopResultHead + (iTestResultOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_FehlerNre) + iColWidth - iTextWidth, iTopResultHead + (iTestResultOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                 ' =============================================================================================================================================================================
                 '                               Auswertung
@@ -331,31 +316,31 @@ Public Class clPDF
                             '------------------------------------------------------------
                             'Auswertung
                             pdfPageText = "Auswertung"
-                            graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iColWidth, iTextHeight), XStringFormats.TopLeft)
                             ' Rohwert
                             pdfPageText = "Rohwert"
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW3 + iRecExplOffset - iTextWidth, iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW3 + iColWidth - iTextWidth, iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                             ' ZWert
                             pdfPageText = "Z-Wert"
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW4 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW4 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                             ' PR-Wert
                             pdfPageText = "PR"
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                             ' Rohwert
                             pdfPageText = "Rohwert"
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW7 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW7 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                             ' ZWert
                             pdfPageText = "Z-Wert"
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW8 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW8 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                             ' PR-Wert
                             pdfPageText = "PR"
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW9 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW9 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                             '------------------------------------------------------------
                             ' Aufgaben 1 ... 6
                             graph.DrawLine(iLnSlim, iX_EvalROW2 - 10, iTopEvaluation + (iEvalOffset * 1), iX_EvalROW2 - 10, iTopEvaluation + Math.Round(iEvalOffset * 9.5))
@@ -372,39 +357,39 @@ Public Class clPDF
                             ' rows 8 and 9, at 720 and 745.
                             For iTestValueIdx = 1 To nAufgaben
                                 pdfPageText = "Aufgabe " & iTestValueIdx.ToString()
-                                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                                graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                                 pTestwerte = Test.getTestWerte(iTestValueIdx)
                                 If Not pTestwerte Is Nothing Then
                                     pdfPageText = "Qualität¹:"
-                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW2, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW2, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                                     pdfPageText = pTestwerte.AS_Q_String()
                                     iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW3) + iRecExplOffset - iTextWidth, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
+                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW3) + iColWidth - iTextWidth, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
 
                                     pdfPageText = pTestwerte.Z_Q
                                     iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW4 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
+                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW4 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
 
                                     pdfPageText = pTestwerte.PR_Q
                                     iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
+                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
 
                                     pdfPageText = "Zeit²:"
-                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW6, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW6, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                                     pdfPageText = pTestwerte.AS_Zeit_String()
                                     iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW7) + iRecExplOffset - iTextWidth, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
+                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW7) + iColWidth - iTextWidth, iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
 
                                     pdfPageText = pTestwerte.Z_Zeit
                                     iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW8 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
+                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW8 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
 
                                     pdfPageText = pTestwerte.PR_Zeit
                                     iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW9 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
+                                    graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW9 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * (iTestValueIdx + 1)), iTextWidth, iTextHeight), XStringFormats.TopLeft)
                                 End If
                             Next
 
@@ -415,63 +400,63 @@ Public Class clPDF
                             ' The line drawn above is at 520 + Round(193.75) = 714, just above the
                             ' totals at 720.
                             pdfPageText = "Gesamttest"
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = "Richtige²:"
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW2, iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW2, iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.ASRichtigeGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW3) + iRecExplOffset - iTextWidth, iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW3) + iColWidth - iTextWidth, iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.ZRichtigeGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW4 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW4 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.PRRichtigeGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = "Regelbrüche¹:"
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW6, iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW6, iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.ASFehlerGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW7) + iRecExplOffset - iTextWidth, iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW7) + iColWidth - iTextWidth, iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.ZFehlerGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW8 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW8 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.PRFehlerGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW9 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 8), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW9 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 8), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = "Qualität²:"
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW2, iTopEvaluation + (iEvalOffset * 9), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW2, iTopEvaluation + (iEvalOffset * 9), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.ASQGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW3) + iRecExplOffset - iTextWidth, iTopEvaluation + (iEvalOffset * 9), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW3) + iColWidth - iTextWidth, iTopEvaluation + (iEvalOffset * 9), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.ZQGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW4 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 9), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW4 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 9), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = Test.PRQGes
                             iTextWidth = graph.MeasureString(pdfPageText, iFontBodyRSm).Width
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iRecExplOffset - iTextWidth), iTopEvaluation + (iEvalOffset * 9), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect((iX_EvalROW5 + iColWidth - iTextWidth), iTopEvaluation + (iEvalOffset * 9), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = MsgLegende1
                             ' Footnotes are drawn only for scored tests. Each is a single line in
                             ' the 7-point font, and the rectangle width of 500 does not wrap it.
-                            graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iTopComment, iPageNrY, iTopCommentHead, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iX_Legende, iTopLegende1, iLegendeWidth, iTextHeight), XStringFormats.TopLeft)
                             pdfPageText = MsgLegende2
-                            graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iTopComment, iPageNrX, iTopCommentHead, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iX_Legende, iTopLegende2, iLegendeWidth, iTextHeight), XStringFormats.TopLeft)
                             pdfPageText = MsgLegende3
-                            graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iTopComment, iCutOfOffset, iTopCommentHead, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iX_Legende, iTopLegende3, iLegendeWidth, iTextHeight), XStringFormats.TopLeft)
                             pdfPageText = MsgLegende4
-                            graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iTopComment, iLeft, iTopCommentHead, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontSm, XBrushes.Black, New XRect(iX_Legende, iTopLegende4, iLegendeWidth, iTextHeight), XStringFormats.TopLeft)
 
                         Else
                             'Zu Alter
@@ -479,13 +464,13 @@ Public Class clPDF
                             '------------------------------------------------------------
                             'Auswertung
                             pdfPageText = "Auswertung"
-                            graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                             pdfPageText = "Der Patient ist älter als #PatientMaxAlter Jahre."
                             pdfPageText = pdfPageText.Replace("#PatientMaxAlter", PatientMaxAlter.ToString())
-                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                             ' DrawString breaks no lines, so the second line is drawn on its own.
-                            graph.DrawString("Eine Auswertung wird nicht erstellt.", iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1) + iTextHeight, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                            graph.DrawString("Eine Auswertung wird nicht erstellt.", iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1) + iTextHeight, iColWidth, iTextHeight), XStringFormats.TopLeft)
                         End If
                     Else
                         'Test abgebrochen
@@ -493,10 +478,10 @@ Public Class clPDF
                         '------------------------------------------------------------
                         'Auswertung
                         pdfPageText = "Auswertung"
-                        graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                        graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iColWidth, iTextHeight), XStringFormats.TopLeft)
 
                         pdfPageText = MsgTestAbruch
-                        graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1), iRecExplOffset, iTextHeight), XStringFormats.TopLeft)
+                        graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                     End If
                 End If '.... Auswertung
 

@@ -156,12 +156,12 @@ Public Class clSpielFlaeche
         ' This flag stays False until paint has set up an interactive board, so clicks before then
         ' never reach canvas.Image.
         If vEnableCanvasClick = True Then
-            Dim x, y, tPos, tMove, nError As Integer
+            Dim x, y, ZugZeit, KugelNr, KugelZiel As Integer
             Dim move, stZielpositionKorrekt As Boolean
-            Dim tPosition As clPosition.scrPos
+            Dim vMarkerPos As clPosition.scrPos
             x = e.X
             y = e.Y
-            move = False : tPos = 0 : tMove = 0 : nError = 0
+            move = False : ZugZeit = 0 : KugelNr = 0 : KugelZiel = 0
             stZielpositionKorrekt = False
 
             Dim inView As Boolean = vPosition.getKugelKoord(x, y, DurchmesserKugel)
@@ -178,14 +178,14 @@ Public Class clSpielFlaeche
                             ' arriving in that time is dropped by the check at the top of this
                             ' handler and cannot start a second move on the same bitmap.
                             vEnableCanvasClick = False 'Click-Events abstellen
-                            move = vPosition.moveKugel(canvas, grafObj, x, y, vMoveHoeheMax, tPos, tMove, nError) 'Kugel versetzen
+                            move = vPosition.moveKugel(canvas, grafObj, x, y, vMoveHoeheMax, ZugZeit, KugelNr, KugelZiel) 'Kugel versetzen
                             vEnableCanvasClick = True 'Click-Events reaktivieren
                             If move = True Then 'Wenn Zug möglich
                                 vNMove = vNMove + 1 'Anzahl an Zügen erhöhen
                                 ' Move times are recorded only when a patient was passed to the
                                 ' constructor.
                                 If vPatientFlag = True Then
-                                    mGlobal.Patient.addZugZeiten(vAktuelleAuNr, vNMove, tPos, tMove, nError)
+                                    mGlobal.Patient.addZugZeiten(vAktuelleAuNr, vNMove, ZugZeit, KugelNr, KugelZiel)
                                 End If
                                 CType(frm, frmTOL).ShowLabelErg(3, vNMove.ToString, True)
                             Else
@@ -243,7 +243,7 @@ Public Class clSpielFlaeche
                         End If
                     End If
                 ElseIf e.Button = Windows.Forms.MouseButtons.Right Then '2. Rechte Maus
-                    vPosition.resetMarker(canvas, grafObj, tPosition)
+                    vPosition.resetMarker(canvas, grafObj, vMarkerPos)
                 End If
             End Using
         End If

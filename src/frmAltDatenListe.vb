@@ -47,7 +47,7 @@ Public Class frmAltDatenListe
     ''' A data list with no rows closes the dialog with Abort before it is shown.
     ''' </summary>
     Private Sub frmAltDatenListe_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim isOldVersion As Boolean = False
+        Dim isNewVersion As Boolean = False
 
         ' The select-all box stays hidden and disabled until rows are loaded.
         chckbx_AlleDatensaetze.Visible = False
@@ -58,7 +58,7 @@ Public Class frmAltDatenListe
         dtgrdvwAltDatenLst.Rows.Clear()
         dtgrdvwAltDatenLst.Columns.Clear()
         vFile = New clFile
-        AltDatenLst = vFile.loadFile(isOldVersion)
+        AltDatenLst = vFile.loadFile(isNewVersion)
 
         If AltDatenLst.Count > 0 Then
 
@@ -66,7 +66,7 @@ Public Class frmAltDatenListe
 
             '------------------------------------------------------------------------
             'Einstellung der TextBox Anweisungen für das Importieren 
-            If isOldVersion Then
+            If isNewVersion Then
                 txtbx_ImportAnweisung.Text = strImportAnweisung_NewVersion
             Else
                 txtbx_ImportAnweisung.Text = strImportAnweisung_OldVersion
