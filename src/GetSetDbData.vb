@@ -139,8 +139,6 @@ Public Class GetSetDbData
     ''' each load, which makes the grid's columns anew.
     ''' </summary>
     Public Sub loadPatLst(ByVal dtgrdvwPatLst As DataGridView)
-        Dim gResult As Integer
-        Dim gId_patient As Integer = 0
         Try
             cmd = con.CreateCommand
             cmd.CommandText = "SELECT t1.name as Name, t1.vorname as Vorname, t1.geburtsdatum as Geburtsdatum, t1.geschlecht as Geschlecht, CASE WHEN t2.bezeichnung IS NULL THEN '-' ELSE t2.bezeichnung END AS Ausbildung, t1.ausbildungsjahre as AusbildungsJahre, t1.timestamp as AnlegeZeitpunkt, t1.id AS id, t1.id_ausbildung, t1.id_diagnose " & _
@@ -228,7 +226,6 @@ Public Class GetSetDbData
     ''' </summary>
     Public Function deletePatData(ByVal id As Integer) As Integer
         Dim gResult As Integer = 0
-        Dim vId_patient As Integer = 0
         Try
             cmd = con.CreateCommand
             cmd.CommandText = "delete from tb_patient where id = @id "

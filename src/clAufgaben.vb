@@ -1,5 +1,3 @@
-Imports System.Collections.ArrayList
-
 Public Class clAufgaben
     ''' <summary>
     ''' One task; serie "U" holds the practice tasks that the other lookups put in front of each
@@ -144,9 +142,6 @@ Public Class clAufgaben
 
 
         GSD.close()
-
-        letzteSerie = "-"
-        aktSerie = "-"
 
         ' Rows must arrive grouped by serie; a serie that appears again after another one is
         ' loaded a second time.

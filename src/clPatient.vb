@@ -20,7 +20,6 @@ Public Class clPatient
     Public Sub New()
         vIsDummyPatient = False
         Me.vId = -1
-        vIsDummyPatient = False
     End Sub
     Public Sub New(ByVal Name As String, ByVal Vorname As String, ByVal Geschlecht As Char, ByVal Geburtsdatum As String, ByVal AusbildungsJahre As Integer)
         Me.vName = Name
@@ -108,7 +107,7 @@ Public Class clPatient
     Public Sub addErgebnisTest(ByVal vNMinGes As Integer, vNRichtigeGes As Integer, vNFehlerGes As Integer, vNErgGes As Integer, vQGes As String, vZRichtigeGes As String, vZFehlerGes As String, vZQGes As String, vPRRichtigeGes As String, vPRFehlerGes As String, vPRQGes As String)
         Me.vTest.NErgGes = vNErgGes.ToString
         Me.vTest.NMinGes = vNMinGes.ToString
-        Me.vTest.QGes = vQGes.ToString
+        Me.vTest.QGes = vQGes
         Me.vTest.ZQGes = vZQGes
         Me.vTest.PRQGes = vPRQGes
         Me.vTest.NRichtigeGes = vNRichtigeGes
@@ -288,7 +287,7 @@ Public Class clPatient
     Public ReadOnly Property AusbildungsJahreStr As String
         Get
             ' Zero years is shown as "-" rather than "0".
-            If Me.vAusbildungsJahre = 0 Or vAusbildungsJahre = 0 Then
+            If Me.vAusbildungsJahre = 0 Then
                 Return "-"
             Else
                 Return vAusbildungsJahre.ToString
@@ -340,13 +339,8 @@ Public Class clPatient
     Public Function SaveImpPatient() As Boolean
         Dim db As New GetSetDbData
         Dim retVal As Boolean = False
-        Dim idPat As Integer = -1
-        Dim idTest As Integer = -1
-        Dim i, j, idZugZeiten As Integer
-        Dim idZugZeit As Integer = -1
+        Dim i As Integer
         Dim idErg As Integer = -1
-        Dim idAufgabe As Integer = -1
-        Dim idZug As Integer = -1
 
         Try
             db.Open()
@@ -403,7 +397,7 @@ Public Class clPatient
             Dim db As New GetSetDbData
             db.Open()
             idErg = db.insertTest(Me.vId, Me.vTest.AufgabenSerie, Me.vTest.TestDatum, Me.vTest.TestStartZeitpunkt, Me.vTest.TestEndZeitpunkt, Me.vTest.Status, Me.vTest.TestStatus)
-            Dim i, j As Integer
+            Dim i As Integer
             For i = 0 To Me.vTest.TestErgebnisse.Count - 1
                 Dim erg As clTestWerte = Me.vTest.TestErgebnisse(i)
                 If erg.Au_Nr > 2 Then  'auslassen der Tutorial Aufgaben 1 und 2

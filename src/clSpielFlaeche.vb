@@ -60,14 +60,14 @@ Public Class clSpielFlaeche
         ' All sizes derive from the canvas size. With height 200 and width 400: radius 20,
         ' diameter 40, rod width 7 (Math.Round rounds halves to even).
         RadiusKugel = CInt(Math.Round(height / 10))
-        DurchmesserKugel = CInt(RadiusKugel * 2)
+        DurchmesserKugel = RadiusKugel * 2
 
         BreiteStab = CInt(Math.Round(RadiusKugel / 3))
 
         ' Each rod is one ball diameter taller than the one before, plus one rod width, so rod 1
         ' holds one ball, rod 2 two and rod 3 three. In the example the heights are 47, 87 and
         ' 127.
-        HoeheStab1 = CInt(DurchmesserKugel + BreiteStab)
+        HoeheStab1 = DurchmesserKugel + BreiteStab
         HoeheStab2 = HoeheStab1 + DurchmesserKugel
         HoeheStab3 = HoeheStab2 + DurchmesserKugel
 
@@ -82,54 +82,54 @@ Public Class clSpielFlaeche
         ' Tops are staggered by one diameter so every rod ends on the same line. In the example
         ' the tops are 40, 80 and 120, and each rod ends at 167.
         OberkanteStab3 = CInt(Math.Round(height / 5))
-        OberkanteStab2 = CInt(OberkanteStab3 + DurchmesserKugel)
-        OberkanteStab1 = CInt(OberkanteStab2 + DurchmesserKugel)
+        OberkanteStab2 = OberkanteStab3 + DurchmesserKugel
+        OberkanteStab1 = OberkanteStab2 + DurchmesserKugel
 
         ' The bar spans three rod distances starting at an eighth of the width, 50 to 350 in the
         ' example, so it reaches half a distance past the outer rods.
-        BreiteBalken = CInt(3 * AbstandMittelLinien)
+        BreiteBalken = 3 * AbstandMittelLinien
         HoeheBalken = BreiteStab
         LinkeKanteBalken = CInt(Math.Round(width / 8))
         ' The bar top is the bottom line of all rods (167 in the example).
-        OberKanteBalken = CInt(OberkanteStab1 + DurchmesserKugel + BreiteStab)
+        OberKanteBalken = OberkanteStab1 + DurchmesserKugel + BreiteStab
 
         X1B = LinkeKanteBalken
         Y1B = OberKanteBalken
-        X2B = CInt(LinkeKanteBalken + BreiteBalken)
-        Y2B = CInt(OberKanteBalken + HoeheBalken)
+        X2B = LinkeKanteBalken + BreiteBalken
+        Y2B = OberKanteBalken + HoeheBalken
 
         X1S1 = CInt(Stab1 - BreiteStab / 2)
         Y1S1 = OberkanteStab1
-        X2S1 = CInt(X1S1 + BreiteStab)
-        Y2S1 = CInt(Y1S1 + HoeheStab1 + 1)
+        X2S1 = X1S1 + BreiteStab
+        Y2S1 = Y1S1 + HoeheStab1 + 1
 
-        X1S2 = CInt(X1S1 + AbstandMittelLinien)
+        X1S2 = X1S1 + AbstandMittelLinien
         Y1S2 = OberkanteStab2
-        X2S2 = CInt(X1S2 + BreiteStab)
-        Y2S2 = CInt(Y1S2 + HoeheStab2 + 1)
+        X2S2 = X1S2 + BreiteStab
+        Y2S2 = Y1S2 + HoeheStab2 + 1
 
-        X1S3 = CInt(X1S2 + AbstandMittelLinien)
+        X1S3 = X1S2 + AbstandMittelLinien
         Y1S3 = OberkanteStab3
-        X2S3 = CInt(X1S3 + BreiteStab)
-        Y2S3 = CInt(Y1S3 + HoeheStab3 + 1)
+        X2S3 = X1S3 + BreiteStab
+        Y2S3 = Y1S3 + HoeheStab3 + 1
 
         X1BU = CInt(X1S1 + Math.Round(BreiteStab / 2))
         X2BU = CInt(X1S2 + Math.Round(BreiteStab / 2))
         X3BU = CInt(X1S3 + Math.Round(BreiteStab / 2))
 
-        Y1BU = CInt(Y2S1 + RadiusKugel)
-        Y2BU = CInt(Y2S2 + RadiusKugel)
-        Y3BU = CInt(Y2S3 + RadiusKugel)
+        Y1BU = Y2S1 + RadiusKugel
+        Y2BU = Y2S2 + RadiusKugel
+        Y3BU = Y2S3 + RadiusKugel
 
         ' Ball centres for the three slots on a rod: one radius above the bar, then one diameter
         ' higher each. In the example these are 147, 107 and 67.
-        unten = CInt(OberKanteBalken - RadiusKugel)
+        unten = OberKanteBalken - RadiusKugel
         mitte = unten - 2 * RadiusKugel
         oben = mitte - 2 * RadiusKugel
 
         ' Upper limit for the movement passed to moveKugel: one diameter above the top slot (27 in
         ' the example).
-        vMoveHoeheMax = oben - DurchmesserKugel * 1
+        vMoveHoeheMax = oben - DurchmesserKugel
 
 
         frm.Controls.Add(canvas)

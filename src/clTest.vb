@@ -306,8 +306,6 @@ Public Class clTest
     End Sub
     Public Sub addErgebnisAufgabe(ByVal au_nr As Integer, ByVal n_erg As Integer, ByVal n_f1 As Integer, ByVal n_f2 As Integer, ByVal isAufgabeGeloest As Boolean)
         'Wg. Ändern in der Nachkontrolle
-        Dim neuesErgebnis As Boolean = False
-
         ' Only updates a task already added with addAufgabe; an unknown task number is silently
         ' ignored.
         For i As Integer = 0 To vTestWerte.Count - 1
@@ -317,7 +315,6 @@ Public Class clTest
                 myTestWert.N_F1 = n_f1
                 myTestWert.N_F2 = n_f2
                 myTestWert.isAufgabeGeloest = isAufgabeGeloest
-                neuesErgebnis = True
                 Exit For
             End If
         Next
@@ -325,8 +322,6 @@ Public Class clTest
     End Sub
     Public Sub addQualitaetAufgabe(ByVal au_nr As Integer, ByVal rs_q_au As Single, ByVal as_q_au As Single, ByVal rs_zeit_au As Single, ByVal as_zeit_au As Single, ByVal z_q_au As String, ByVal z_zeit_au As String, ByVal pr_q_au As String, ByVal pr_zeit_au As String)
         'Wg. Ändern in der Nachkontrolle
-        Dim neueQualitaet As Boolean = False
-
         ' Like addErgebnisAufgabe, nothing happens when no task with this number exists.
         For i As Integer = 0 To vTestWerte.Count - 1
             Dim myTestWert As clTestWerte = CType(vTestWerte(i), clTestWerte)
@@ -339,7 +334,6 @@ Public Class clTest
                 myTestWert.Z_Zeit = z_zeit_au
                 myTestWert.PR_Q = pr_q_au
                 myTestWert.PR_Zeit = pr_zeit_au
-                neueQualitaet = True
                 Exit For
             End If
         Next

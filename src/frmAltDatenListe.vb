@@ -123,7 +123,6 @@ Public Class frmAltDatenListe
     ''' bad cell, so one bad row blocks the whole import.
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        Dim dummy As DialogResult
         Dim vPatient As clPatient
         Dim vDone As Boolean = False
         Dim ImportRows As Integer
@@ -135,7 +134,7 @@ Public Class frmAltDatenListe
 
         ' In the demo build nothing is imported and the dialog stays open.
         If isDemoVersion Then
-            dummy = MessageBox.Show(MSGAltDatenDemoversion, "Mitteilung", MessageBoxButtons.OKCancel)
+            MessageBox.Show(MSGAltDatenDemoversion, "Mitteilung", MessageBoxButtons.OKCancel)
 
         Else
 
@@ -174,7 +173,7 @@ Public Class frmAltDatenListe
             '--------------------------------------------------------------------
 
             If blnFieldsError Then
-                dummy = MessageBox.Show(MsgImportAnweisungDatensaetze, "Mitteilung", MessageBoxButtons.OKCancel)
+                MessageBox.Show(MsgImportAnweisungDatensaetze, "Mitteilung", MessageBoxButtons.OKCancel)
             Else
                 For zeile As Integer = 0 To dtgrdvwAltDatenLst.Rows.Count - 1
                     If dtgrdvwAltDatenLst.Rows(zeile).Cells(ColIndexImport).Value = True Then
@@ -278,12 +277,12 @@ Public Class frmAltDatenListe
 
                 Next
                 If ImportRows > 0 Or ImportErrors > 0 Then
-                    dummy = MessageBox.Show(MsgImportErfolgreich.Replace("#ImportRows", ImportRows.ToString).Replace("#ImportErrors", ImportErrors.ToString), "Mitteilung", MessageBoxButtons.OK)
+                    MessageBox.Show(MsgImportErfolgreich.Replace("#ImportRows", ImportRows.ToString).Replace("#ImportErrors", ImportErrors.ToString), "Mitteilung", MessageBoxButtons.OK)
                     ' Setting DialogResult on the modal form closes it. If no row was ticked, the
                     ' dialog stays open.
                     Me.DialogResult = DialogResult.OK
                 Else
-                    dummy = MessageBox.Show(MsgImportKeineDatensaetze, "Mitteilung", MessageBoxButtons.OKCancel)
+                    MessageBox.Show(MsgImportKeineDatensaetze, "Mitteilung", MessageBoxButtons.OKCancel)
                 End If
             End If
         End If

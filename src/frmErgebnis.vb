@@ -84,8 +84,7 @@ Public Class frmErgebnis
             'PDF-Seite erstellen
             vPDF.crtPDFPage(aPat)
         Else
-            Dim vMsgboxResult As DialogResult
-            vMsgboxResult = MessageBox.Show("Kein Datensatz ausgewählt oder vorhanden.", "Mitteilung", MessageBoxButtons.OK)
+            MessageBox.Show("Kein Datensatz ausgewählt oder vorhanden.", "Mitteilung", MessageBoxButtons.OK)
         End If
     End Sub
 
@@ -132,8 +131,7 @@ Public Class frmErgebnis
             'Daten exportieren
             vFile.crtFile(aPatient)
         Else
-            Dim vMsgboxResult As DialogResult
-            vMsgboxResult = MessageBox.Show("Kein Datensatz ausgewählt oder vorhanden.", "Mitteilung", MessageBoxButtons.OK)
+            MessageBox.Show("Kein Datensatz ausgewählt oder vorhanden.", "Mitteilung", MessageBoxButtons.OK)
         End If
     End Sub
 
@@ -174,8 +172,7 @@ Public Class frmErgebnis
             End If
         Else
             'Nachricht
-            Dim vMsgboxResult As DialogResult
-            vMsgboxResult = MessageBox.Show(MsgFrageTestLoeschenNichtGewaehlt, "Mitteilung", MessageBoxButtons.OK)
+            MessageBox.Show(MsgFrageTestLoeschenNichtGewaehlt, "Mitteilung", MessageBoxButtons.OK)
         End If
     End Sub
 

@@ -106,7 +106,7 @@ Public Class frmMain
                 End If
             End If
         Else
-            Dim dr As DialogResult = MessageBox.Show(MsgFragePatientWaehlen, "Mitteilung", MessageBoxButtons.OK)
+            MessageBox.Show(MsgFragePatientWaehlen, "Mitteilung", MessageBoxButtons.OK)
             Return
         End If
 

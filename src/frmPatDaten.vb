@@ -64,7 +64,6 @@ Public Class frmPatDaten
             txtbxName.Text = ""
             txtbxVorname.Text = ""
             txtbxGeburtsDatum.Text = ""
-            txtbxName.Text = ""
             txtbxAusbildungsJahre.Text = ""
             'Comboboxes laden
             sd.Open()
@@ -78,7 +77,6 @@ Public Class frmPatDaten
             txtbxName.Text = Patient.Name
             txtbxVorname.Text = Patient.Vorname
             txtbxGeburtsDatum.Text = Patient.Geburtsdatum
-            txtbxName.Text = Patient.Name
             txtbxAusbildungsJahre.Text = Patient.AusbildungsJahre.ToString
             'radiobuttons setzen
             If Patient.Geschlecht = "w" Then

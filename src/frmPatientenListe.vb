@@ -7,7 +7,7 @@ Public Class frmPatientenListe
     Private id_ausbildung As Integer
     Private id_diagnose As Integer
     Private AusbildungsJahre As Integer
-    Private Name As String
+    Private Nachname As String
     Private Vorname As String
     Private Geburtsdatum As String
     Private Geschlecht As Char
@@ -65,7 +65,7 @@ Public Class frmPatientenListe
             id_patient = vDataGridViewRow.Cells("id").Value
             id_ausbildung = vDataGridViewRow.Cells("id_ausbildung").Value
             id_diagnose = vDataGridViewRow.Cells("id_diagnose").Value
-            Name = vDataGridViewRow.Cells("Name").Value.ToString
+            Nachname = vDataGridViewRow.Cells("Name").Value.ToString
             Vorname = vDataGridViewRow.Cells("Vorname").Value.ToString
             Geschlecht = vDataGridViewRow.Cells("Geschlecht").Value.ToString
             Geburtsdatum = Microsoft.VisualBasic.Format(vDataGridViewRow.Cells("GeburtsDatum").Value, strFormat_ddMMyyyy)
@@ -73,7 +73,7 @@ Public Class frmPatientenListe
             AusbildungsJahre = vDataGridViewRow.Cells("AusbildungsJahre").Value.ToString
             Timestamp = vDataGridViewRow.Cells("AnlegeZeitpunkt").Value.ToString
 
-            Patient = New clPatient(id_patient, Name, Vorname, Geschlecht, Geburtsdatum, AusbildungsJahre, id_ausbildung, id_diagnose)
+            Patient = New clPatient(id_patient, Nachname, Vorname, Geschlecht, Geburtsdatum, AusbildungsJahre, id_ausbildung, id_diagnose)
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
@@ -117,7 +117,7 @@ Public Class frmPatientenListe
 
         Else
 
-            vDialogResult = MessageBox.Show(MsgFragePatientLoeschenNichtGewaehlt, "Mitteilung", MessageBoxButtons.OK)
+            MessageBox.Show(MsgFragePatientLoeschenNichtGewaehlt, "Mitteilung", MessageBoxButtons.OK)
 
         End If
 

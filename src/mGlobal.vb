@@ -131,12 +131,6 @@ Module mGlobal
                 fontXXBig = fontSF14
                 fontImportAnweisung = fontSF10
                 fontTestAnweisung = fontSF10
-            Case Aufl_1920x1080
-                fontSmall = fontSF10
-                fontBig = fontSF12
-                fontXXBig = fontSF14
-                fontImportAnweisung = fontSF10
-                fontTestAnweisung = fontSF10
             Case Aufl_1680x1050
                 fontSmall = fontSF10
                 fontBig = fontSF12
