@@ -396,16 +396,16 @@ Public Class GetSetDbData
         Dim vFehlersumme As Integer
         Dim vZugErgebnis As Integer
         Dim vErgNr As Integer
-        Dim vFehlerN_min As Integer
+        Dim vN_min As Integer
         Dim vFehlerN_f1 As Integer
         Dim vFehlerN_f2 As Integer
-        Dim vGesamtAufgaben As Integer
+        Dim vGesamtN_min As Integer
         Dim vGesamtErgebnisse As Integer
-        Dim vGesamtFehler As Integer
-        Dim vGeschwindigkeit As String
+        Dim vGesamtRichtige As Integer
+        Dim vQGes As String
 
-        Dim vAwPR_P As String
-        Dim vAwPR_zu_Rs As String
+        Dim vAfPR_Tab2 As String
+        Dim vAwZ_Wert_Tab2 As String
         Dim vAwZ_Wert_Tab10 As String
         Dim vAfPR_Tab10 As String
         Dim vAwZ_Wert_Tab3 As String
@@ -474,8 +474,8 @@ Public Class GetSetDbData
             Dim vNormWerte As clNormWerte = New clNormWerte(vNormWertTbl)
             'Testergebnisse wie Fehler, Zugzeiten, Zugziele verarbeiten.
             vGesamtErgebnisse = 0
-            vGesamtFehler = 0
-            vGesamtAufgaben = 0
+            vGesamtRichtige = 0
+            vGesamtN_min = 0
             vZugErgebnis = 0
             vFehlersumme = 0
             vErgNr = 1
@@ -483,11 +483,11 @@ Public Class GetSetDbData
 
             ' Every overall result starts as "-" so a value that is never reached below shows as
             ' not available.
-            vAwPR_zu_Rs = "-"
-            vAwPR_P = "-"
+            vAwZ_Wert_Tab2 = "-"
+            vAfPR_Tab2 = "-"
             vAwZ_Wert_Tab10 = "-"
             vAfPR_Tab10 = "-"
-            vGeschwindigkeit = "-"
+            vQGes = "-"
             vAwZ_Wert_Tab3 = "-"
             vAfPR_Tab3 = "-"
 
@@ -508,7 +508,7 @@ Public Class GetSetDbData
                     If vAufgabenTbl.Rows(vAufgabe)("au_nr") IsNot Nothing Then
                         vAu_nr = vAufgabenTbl.Rows(vAufgabe)("au_nr")
 
-                        vFehlerN_min = vAufgabenTbl.Rows(vAufgabe)("n_min")
+                        vN_min = vAufgabenTbl.Rows(vAufgabe)("n_min")
                         ' vErgNr is overwritten for each task from n_erg; the start value of 1 set
                         ' above is never used for a calculation.
                         vErgNr = vAufgabenTbl.Rows(vAufgabe)("n_erg")
@@ -525,18 +525,18 @@ Public Class GetSetDbData
                         End If
 
                         ' Counts the tasks where the moves used equal the minimal number of moves.
-                        If vFehlerN_min = vErgNr Then
-                            vGesamtFehler = vGesamtFehler + 1
+                        If vN_min = vErgNr Then
+                            vGesamtRichtige = vGesamtRichtige + 1
                         End If
 
-                        ' Running sums over all tasks: n_min into vGesamtAufgaben, n_erg into
+                        ' Running sums over all tasks: n_min into vGesamtN_min, n_erg into
                         ' vZugErgebnis and n_f1 into vFehlersumme. They feed the overall results
                         ' after the loop.
-                        vGesamtAufgaben = vGesamtAufgaben + vFehlerN_min
+                        vGesamtN_min = vGesamtN_min + vN_min
                         vZugErgebnis = vZugErgebnis + vErgNr
                         vFehlersumme = vFehlersumme + vFehlerN_f1
 
-                        vPatient.addAufgabe(vAu_nr, vFehlerN_min)
+                        vPatient.addAufgabe(vAu_nr, vN_min)
                         vPatient.addErgebnisAufgabe(vAu_nr, vErgNr, vFehlerN_f1, vFehlerN_f2, vErgebnisTest)
 
                         'Grundtabelle für Zugzeiten
@@ -600,7 +600,7 @@ Public Class GetSetDbData
                             ' and n_erg 5 give 0.8. The next step turns the first move's time into
                             ' a percentage of the task's total move time, e.g. 3000 of 12000 gives
                             ' 25.
-                            vZiffernwert_t1_pos_zeit = vFehlerN_min / vErgNr
+                            vZiffernwert_t1_pos_zeit = vN_min / vErgNr
 
                             'Konvertierung von Sekunden in Prozent (0 without move times)
                             vPdiff_t1_pos_u_zeit_zu_koord = If(vGesamtZugseit_AU > 0, vZugzeit_1 * 100 / vGesamtZugseit_AU, 0)
@@ -661,13 +661,13 @@ Public Class GetSetDbData
                     ' minimal moves is corrected for age and education years, then rounded to a
                     ' whole number. Math.Round sends a .5 to the even number, so 2.5 becomes 2 and
                     ' 3.5 becomes 4.
-                    Dim vGesamtErg As Single = vGesamtFehler
-                    Dim vGesamtFehler_tab2 As Single
+                    Dim vRichtige As Single = vGesamtRichtige
+                    Dim vRichtige_tab2 As Single
                     'Rohwerte (vZiffernwert) abfragen, Korrekturwert berechnen und anzeigen
-                    vGesamtFehler_tab2 = Math.Round(vNormWerte.RS_Korrektur_Tab2(vGesamtErg, vAge, vPatient.AusbildungsJahre), 0)
-                    'Tabelle 2: vGesamtFehler_tab2 als Zifferwert in die Normwerte Tab2 schicken und AwZwert und AfPR ermitteln
-                    vAwPR_zu_Rs = vNormWerte.getZ_Wert(2, vGesamtFehler_tab2)
-                    vAwPR_P = vNormWerte.get_PR(2, vGesamtFehler_tab2)
+                    vRichtige_tab2 = Math.Round(vNormWerte.RS_Korrektur_Tab2(vRichtige, vAge, vPatient.AusbildungsJahre), 0)
+                    'Tabelle 2: vRichtige_tab2 als Zifferwert in die Normwerte Tab2 schicken und AwZwert und AfPR ermitteln
+                    vAwZ_Wert_Tab2 = vNormWerte.getZ_Wert(2, vRichtige_tab2)
+                    vAfPR_Tab2 = vNormWerte.get_PR(2, vRichtige_tab2)
 
                     ' Tables 10 and 3 need all six tasks solved. Table 10 takes the summed n_f1
                     ' without correction. Table 3 takes summed minimal moves over summed moves
@@ -680,25 +680,25 @@ Public Class GetSetDbData
                         vAfPR_Tab10 = vNormWerte.get_PR(10, vGesamtFehler_tab10)
 
                         'Tabekle 3 Vorbereiten.
-                        vGeschwindigkeit = (vGesamtAufgaben / vZugErgebnis).ToString("0.00").Replace(".", ",")
-                        Dim vGesamtFehler_tab7 As Single = vGesamtAufgaben / vZugErgebnis
+                        vQGes = (vGesamtN_min / vZugErgebnis).ToString("0.00").Replace(".", ",")
+                        Dim vQualitaet As Single = vGesamtN_min / vZugErgebnis
 
-                        Dim vGesamtFehler_tab16 As Single
+                        Dim vQualitaet_tab3 As Single
                         'Rohwerte (vZiffernwert) abfragen, Korrekturwert berechnen und anzeigen
-                        vGesamtFehler_tab16 = vNormWerte.RS_Korrektur_Tab3(vGesamtFehler_tab7, vAge, vPatient.AusbildungsJahre)
-                        vAwZ_Wert_Tab3 = vNormWerte.getZ_Wert(3, vGesamtFehler_tab16)
-                        vAfPR_Tab3 = vNormWerte.get_PR(3, vGesamtFehler_tab16)
+                        vQualitaet_tab3 = vNormWerte.RS_Korrektur_Tab3(vQualitaet, vAge, vPatient.AusbildungsJahre)
+                        vAwZ_Wert_Tab3 = vNormWerte.getZ_Wert(3, vQualitaet_tab3)
+                        vAfPR_Tab3 = vNormWerte.get_PR(3, vQualitaet_tab3)
                         ' Decimal values get two places and any point is replaced by a comma, so
                         ' the text always shows a comma whatever the current culture.
-                        vPatient.addErgebnisTest(vGesamtAufgaben.ToString, vZugErgebnis.ToString, vGesamtFehler.ToString, vFehlersumme.ToString, vGeschwindigkeit, vGesamtFehler_tab7.ToString("0.00").Replace(".", ","), vGesamtFehler_tab16.ToString("0.00").Replace(".", ","), vAwZ_Wert_Tab3, vAfPR_Tab3, vGesamtErg.ToString, vGesamtFehler_tab2.ToString("0.00").Replace(".", ","), vAwPR_zu_Rs, vAwPR_P, vGesamtFehler_tab10.ToString, vGesamtFehler_tab11.ToString("0.00").Replace(".", ","), vAwZ_Wert_Tab10, vAfPR_Tab10)
+                        vPatient.addErgebnisTest(vGesamtN_min.ToString, vZugErgebnis.ToString, vGesamtRichtige.ToString, vFehlersumme.ToString, vQGes, vQualitaet.ToString("0.00").Replace(".", ","), vQualitaet_tab3.ToString("0.00").Replace(".", ","), vAwZ_Wert_Tab3, vAfPR_Tab3, vRichtige.ToString, vRichtige_tab2.ToString("0.00").Replace(".", ","), vAwZ_Wert_Tab2, vAfPR_Tab2, vGesamtFehler_tab10.ToString, vGesamtFehler_tab11.ToString("0.00").Replace(".", ","), vAwZ_Wert_Tab10, vAfPR_Tab10)
                     Else
-                        vPatient.addErgebnisTest(vGesamtAufgaben.ToString, vZugErgebnis.ToString, vGesamtFehler.ToString, vFehlersumme.ToString, "-", "-", "-", "-", "-", vGesamtErg.ToString, vGesamtFehler_tab2.ToString("0.00").Replace(".", ","), vAwPR_zu_Rs, vAwPR_P, "-", "-", "-", "-")
+                        vPatient.addErgebnisTest(vGesamtN_min.ToString, vZugErgebnis.ToString, vGesamtRichtige.ToString, vFehlersumme.ToString, "-", "-", "-", "-", "-", vRichtige.ToString, vRichtige_tab2.ToString("0.00").Replace(".", ","), vAwZ_Wert_Tab2, vAfPR_Tab2, "-", "-", "-", "-")
                     End If
                 Else
-                    vPatient.addErgebnisTest(vGesamtAufgaben.ToString, vZugErgebnis.ToString, vGesamtFehler.ToString, "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-")
+                    vPatient.addErgebnisTest(vGesamtN_min.ToString, vZugErgebnis.ToString, vGesamtRichtige.ToString, "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-")
                 End If
             Else
-                vPatient.addErgebnisTest(vGesamtAufgaben.ToString, vZugErgebnis.ToString, vGesamtFehler.ToString, "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-")
+                vPatient.addErgebnisTest(vGesamtN_min.ToString, vZugErgebnis.ToString, vGesamtRichtige.ToString, "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-", "-")
             End If
 
         Catch ex As Exception
