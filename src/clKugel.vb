@@ -22,7 +22,7 @@ Public Class clKugel
 
         vRadius = Radius
         vBrush = New SolidBrush(vFarbe)
-        createHintergrundMEM()
+        createKugelBmp()
     End Sub
 
     Public Sub New(ByVal Farbe As Color, ByVal Radius As Integer, ByVal Position As Point)
@@ -30,7 +30,7 @@ Public Class clKugel
         vFarbe = Farbe
         vRadius = Radius
         vBrush = New SolidBrush(vFarbe)
-        createHintergrundMEM()
+        createKugelBmp()
     End Sub
 
     Public ReadOnly Property KugelNr As Integer
@@ -57,7 +57,7 @@ Public Class clKugel
         g.FillEllipse(vBrush, PosX - vRadius, PosY - vRadius, vRadius * 2, vRadius * 2)
     End Sub
 
-    Private Sub createHintergrundMEM()
+    Private Sub createKugelBmp()
         ' The bitmap is 2 px larger than the diameter and the ellipse starts at (1,1), giving a
         ' one-pixel margin. vBrush must be set before this call.
         vKugelBmp = New Bitmap(vRadius * 2 + 2, vRadius * 2 + 2)
