@@ -8,11 +8,11 @@ Public Class clFile
     Private Function testAltDatenFormat(ByVal Titelzeile As String) As Boolean
         Dim testOK As Boolean = False
         Dim sarr() As String
-        Dim indbased As Integer
+        Dim nSpalten As Integer
 
-        indbased = Titelzeile.Split(";").Length
+        nSpalten = Titelzeile.Split(";").Length
 
-        If indbased >= 85 Then
+        If nSpalten >= 85 Then
             sarr = Titelzeile.Split(";")
 
             ' And/Or do not short-circuit, so every index here is read. The length check above

@@ -272,8 +272,8 @@ Public Class clPDF
                         End If
                         ' A longer text keeps its first 69 characters plus "...", which makes 72
                         ' in all. A text of exactly 70 characters is printed unchanged.
-                        If pdfPageText.Length > 70 Then
-                            pdfPageText = pdfPageText.Substring(0, 69) & "..."
+                        If pdfPageText.Length > MaxLenString_ZugZeitenAusgabe Then
+                            pdfPageText = pdfPageText.Substring(0, MaxLenString_ZugZeitenAusgabe - 1) & "..."
                         End If
                         graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_ComplZeitAnfang, iTopResultHead + (iTestResultOffset * (iLoopIdx + 1)), iColWidth, iTextHeight), XStringFormats.TopLeft)
 
