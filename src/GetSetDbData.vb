@@ -296,7 +296,7 @@ Public Class GetSetDbData
     ''' </summary>
     Public Function insertTestWerte(ByVal id_patient As Integer, ByVal id_test As Integer, ByVal au_nr As Integer, ByVal n_min As Integer, ByVal n_erg As Integer, ByVal n_f1 As Integer, ByVal n_f2 As Integer, ByVal erg As Integer) As Integer
         Dim gResult As Integer = 0
-        Dim vId_Test As Integer = 0
+        Dim vId_TestWerte As Integer = 0
 
         Try
             cmd = con.CreateCommand
@@ -312,12 +312,12 @@ Public Class GetSetDbData
             cmd.Parameters.AddWithValue("@Timestamp", Date.Now)
             gResult = cmd.ExecuteNonQuery
             cmd.CommandText = "SELECT @@IDENTITY"
-            vId_Test = Convert.ToInt32(cmd.ExecuteScalar())
+            vId_TestWerte = Convert.ToInt32(cmd.ExecuteScalar())
 
-            insertTestWerte = vId_Test
+            insertTestWerte = vId_TestWerte
         Catch ex As Exception
             MessageBox.Show(ErrMsgInsert.Replace("#TabName", "tb_testwerte") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            insertTestWerte = vId_Test
+            insertTestWerte = vId_TestWerte
         Finally
         End Try
 
@@ -328,7 +328,7 @@ Public Class GetSetDbData
     ''' </summary>
     Public Function insertTestZeiten(ByVal id_patient As Integer, ByVal id_test As Integer, ByVal Au_Nr As Integer, ByVal Zug_Nr As Integer, ByVal ZugZeit As Integer, ByVal Kugel_Nr As Integer, ByVal ZugZiel As Integer) As Integer
         Dim gResult As Integer = 0
-        Dim vTest_id As Integer = 0
+        Dim vId_ZugZeit As Integer = 0
 
         Try
             cmd = con.CreateCommand
@@ -343,12 +343,12 @@ Public Class GetSetDbData
             cmd.Parameters.AddWithValue("@Timestamp", Date.Now)
             gResult = cmd.ExecuteNonQuery
             cmd.CommandText = "SELECT @@IDENTITY"
-            vTest_id = Convert.ToInt32(cmd.ExecuteScalar())
+            vId_ZugZeit = Convert.ToInt32(cmd.ExecuteScalar())
 
-            insertTestZeiten = vTest_id
+            insertTestZeiten = vId_ZugZeit
         Catch ex As Exception
             MessageBox.Show(ErrMsgInsert.Replace("#TabName", "tb_zugzeiten") & ex.Message, "Planungstest Info...", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            insertTestZeiten = vTest_id
+            insertTestZeiten = vId_ZugZeit
         Finally
         End Try
 
@@ -395,7 +395,7 @@ Public Class GetSetDbData
         Dim vAge As Integer
         Dim vFehlersumme As Integer
         Dim vZugErgebnis As Integer
-        Dim vErgNr As Integer
+        Dim vN_erg As Integer
         Dim vN_min As Integer
         Dim vFehlerN_f1 As Integer
         Dim vFehlerN_f2 As Integer
@@ -478,7 +478,6 @@ Public Class GetSetDbData
             vGesamtN_min = 0
             vZugErgebnis = 0
             vFehlersumme = 0
-            vErgNr = 1
 
 
             ' Every overall result starts as "-" so a value that is never reached below shows as
@@ -509,9 +508,7 @@ Public Class GetSetDbData
                         vAu_nr = vAufgabenTbl.Rows(vAufgabe)("au_nr")
 
                         vN_min = vAufgabenTbl.Rows(vAufgabe)("n_min")
-                        ' vErgNr is overwritten for each task from n_erg; the start value of 1 set
-                        ' above is never used for a calculation.
-                        vErgNr = vAufgabenTbl.Rows(vAufgabe)("n_erg")
+                        vN_erg = vAufgabenTbl.Rows(vAufgabe)("n_erg")
 
                         vFehlerN_f1 = vAufgabenTbl.Rows(vAufgabe)("n_f1")
                         vFehlerN_f2 = vAufgabenTbl.Rows(vAufgabe)("n_f2")
@@ -525,7 +522,7 @@ Public Class GetSetDbData
                         End If
 
                         ' Counts the tasks where the moves used equal the minimal number of moves.
-                        If vN_min = vErgNr Then
+                        If vN_min = vN_erg Then
                             vGesamtRichtige = vGesamtRichtige + 1
                         End If
 
@@ -533,11 +530,11 @@ Public Class GetSetDbData
                         ' vZugErgebnis and n_f1 into vFehlersumme. They feed the overall results
                         ' after the loop.
                         vGesamtN_min = vGesamtN_min + vN_min
-                        vZugErgebnis = vZugErgebnis + vErgNr
+                        vZugErgebnis = vZugErgebnis + vN_erg
                         vFehlersumme = vFehlersumme + vFehlerN_f1
 
                         vPatient.addAufgabe(vAu_nr, vN_min)
-                        vPatient.addErgebnisAufgabe(vAu_nr, vErgNr, vFehlerN_f1, vFehlerN_f2, vErgebnisTest)
+                        vPatient.addErgebnisAufgabe(vAu_nr, vN_erg, vFehlerN_f1, vFehlerN_f2, vErgebnisTest)
 
                         'Grundtabelle für Zugzeiten
                         ' id_patient, id_test, Au_nr, Kugel_nr,Zug_nr ,zugzeit, zugziel 
@@ -583,7 +580,7 @@ Public Class GetSetDbData
                         ' Norm values are only computed for tasks marked solved (erg = 1) with at
                         ' least one move, which keeps the division by n_erg off zero. Every other
                         ' task gets zeros and "-" entries.
-                        If (vErgNr > 0 And vErgebnisTest) Then
+                        If (vN_erg > 0 And vErgebnisTest) Then
                             ' Age is taken at the test date of the first task row, not at today's
                             ' date, so results of older tests stay the same when reloaded.
                             vAge = ExactAge(vGeburtsDatum, vStartTestZeit)
@@ -600,7 +597,7 @@ Public Class GetSetDbData
                             ' and n_erg 5 give 0.8. The next step turns the first move's time into
                             ' a percentage of the task's total move time, e.g. 3000 of 12000 gives
                             ' 25.
-                            vZiffernwert_t1_pos_zeit = vN_min / vErgNr
+                            vZiffernwert_t1_pos_zeit = vN_min / vN_erg
 
                             'Konvertierung von Sekunden in Prozent (0 without move times)
                             vPdiff_t1_pos_u_zeit_zu_koord = If(vGesamtZugseit_AU > 0, vZugzeit_1 * 100 / vGesamtZugseit_AU, 0)

@@ -480,7 +480,7 @@ Public Class clPDF
                         pdfPageText = "Auswertung"
                         graph.DrawString(pdfPageText, iFontHead, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation, iColWidth, iTextHeight), XStringFormats.TopLeft)
 
-                        pdfPageText = MsgTestAbruch
+                        pdfPageText = MsgTestAbbruch
                         graph.DrawString(pdfPageText, iFontBodyRSm, XBrushes.Black, New XRect(iX_EvalROW1, iTopEvaluation + (iEvalOffset * 1), iColWidth, iTextHeight), XStringFormats.TopLeft)
                     End If
                 End If '.... Auswertung

@@ -340,7 +340,7 @@ Public Class clPatient
         Dim db As New GetSetDbData
         Dim retVal As Boolean = False
         Dim i As Integer
-        Dim idErg As Integer = -1
+        Dim idTest As Integer = -1
 
         Try
             db.Open()
@@ -364,18 +364,18 @@ Public Class clPatient
             If retVal And (Not Me.vTest Is Nothing) Then
 
                 ' Each import adds a new test row, even for an existing patient.
-                idErg = db.insertTest(Me.vId, Me.vTest.AufgabenSerie, Me.vTest.TestDatum, Me.vTest.TestStartZeitpunkt, Me.vTest.TestEndZeitpunkt, Me.vTest.Status, Me.vTest.TestStatus)
+                idTest = db.insertTest(Me.vId, Me.vTest.AufgabenSerie, Me.vTest.TestDatum, Me.vTest.TestStartZeitpunkt, Me.vTest.TestEndZeitpunkt, Me.vTest.Status, Me.vTest.TestStatus)
 
                 ' Task numbers are stored unchanged here, unlike SaveTestErgebnisse, which drops
                 ' the tutorial tasks and shifts the numbers.
                 For i = 0 To Me.vTest.TestErgebnisse.Count - 1
                     Dim erg As clTestWerte = Me.vTest.TestErgebnisse(i)
-                    db.insertTestWerte(Me.vId, idErg, erg.Au_Nr, erg.N_Min, erg.N_Erg, erg.N_F1, erg.N_F2, erg.erg)
+                    db.insertTestWerte(Me.vId, idTest, erg.Au_Nr, erg.N_Min, erg.N_Erg, erg.N_F1, erg.N_F2, erg.erg)
                 Next
 
                 For i = 0 To Me.vTest.ZugZeiten.Count - 1
                     Dim zz As clZugZeiten = Me.vTest.ZugZeiten(i)
-                    db.insertTestZeiten(Me.vId, idErg, zz.Au_Nr, zz.Zug_Nr, zz.ZugZeit, zz.KugelNr, zz.KugelZiel)
+                    db.insertTestZeiten(Me.vId, idTest, zz.Au_Nr, zz.Zug_Nr, zz.ZugZeit, zz.KugelNr, zz.KugelZiel)
                 Next
                 retVal = True
             End If
@@ -392,18 +392,18 @@ Public Class clPatient
     ''' a new test row.
     ''' </summary>
     Public Sub SaveTestErgebnisse()
-        Dim idErg As Integer = -1
+        Dim idTest As Integer = -1
         If Not Me.vTest Is Nothing Then
             Dim db As New GetSetDbData
             db.Open()
-            idErg = db.insertTest(Me.vId, Me.vTest.AufgabenSerie, Me.vTest.TestDatum, Me.vTest.TestStartZeitpunkt, Me.vTest.TestEndZeitpunkt, Me.vTest.Status, Me.vTest.TestStatus)
+            idTest = db.insertTest(Me.vId, Me.vTest.AufgabenSerie, Me.vTest.TestDatum, Me.vTest.TestStartZeitpunkt, Me.vTest.TestEndZeitpunkt, Me.vTest.Status, Me.vTest.TestStatus)
             Dim i As Integer
             For i = 0 To Me.vTest.TestErgebnisse.Count - 1
                 Dim erg As clTestWerte = Me.vTest.TestErgebnisse(i)
                 If erg.Au_Nr > 2 Then  'auslassen der Tutorial Aufgaben 1 und 2
                     ' Stored task numbers start after the tutorial, so Au_Nr 3 is saved as 1 and
                     ' Au_Nr 4 as 2.
-                    db.insertTestWerte(Me.vId, idErg, erg.Au_Nr - 2, erg.N_Min, erg.N_Erg, erg.N_F1, erg.N_F2, erg.erg)
+                    db.insertTestWerte(Me.vId, idTest, erg.Au_Nr - 2, erg.N_Min, erg.N_Erg, erg.N_F1, erg.N_F2, erg.erg)
                 End If
             Next
             For i = 0 To Me.vTest.ZugZeiten.Count - 1
@@ -411,7 +411,7 @@ Public Class clPatient
                 If zz.Au_Nr > 2 Then  'auslassen der Tutorial Aufgaben 1 und 2
                     ' Same offset as the task values, so move times and results keep matching task
                     ' numbers.
-                    db.insertTestZeiten(Me.vId, idErg, zz.Au_Nr - 2, zz.Zug_Nr, zz.ZugZeit, zz.KugelNr, zz.KugelZiel)
+                    db.insertTestZeiten(Me.vId, idTest, zz.Au_Nr - 2, zz.Zug_Nr, zz.ZugZeit, zz.KugelNr, zz.KugelZiel)
                 End If
             Next
             db.close()

@@ -493,6 +493,6 @@ Module mGlobal
     Public Const MsgLegende3 As String = HochGestellte1 & ": Achtung Grobnormen! Bitte Cut-Off-Werte verwenden."
     Public Const MsgLegende4 As String = HochGestellte2 & ": Alters- und bildungskorrigierte Rohwerte."
 
-    Public Const MsgTestAbruch As String = "Der Test wurde abgebrochen. Ein Auswertung wird nicht erstellt."
+    Public Const MsgTestAbbruch As String = "Der Test wurde abgebrochen. Ein Auswertung wird nicht erstellt."
 
 End Module
