@@ -49,20 +49,13 @@ Public Class clAufgaben
             Dim AuNrTemp As Integer
             Dim rtn As New stcAufgabe
             AuNrTemp = AuNr
-            If mitUebungsAufgaben Then
-                If AuNrTemp <= AnzahlAufgaben("U", False) Then
-                    For i = 0 To vAufgLst.Count - 1
-                        rtn = vAufgLst.Item(i)
-                        If rtn.serie = "U" And rtn.aunr = AuNrTemp Then Exit For
-                    Next
-                Else
-                    AuNrTemp = AuNr - AnzahlAufgaben("U", False)
-                    For i = 0 To vAufgLst.Count - 1
-                        rtn = vAufgLst.Item(i)
-                        If rtn.serie = Serie And rtn.aunr = AuNrTemp Then Exit For
-                    Next
-                End If
+            If mitUebungsAufgaben AndAlso AuNrTemp <= AnzahlAufgaben("U", False) Then
+                For i = 0 To vAufgLst.Count - 1
+                    rtn = vAufgLst.Item(i)
+                    If rtn.serie = "U" And rtn.aunr = AuNrTemp Then Exit For
+                Next
             Else
+                If mitUebungsAufgaben Then AuNrTemp = AuNr - AnzahlAufgaben("U", False)
                 For i = 0 To vAufgLst.Count - 1
                     rtn = vAufgLst.Item(i)
                     If rtn.serie = Serie And rtn.aunr = AuNrTemp Then Exit For

@@ -125,11 +125,6 @@ Public Class frmAufgaben
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub frmInit()
-        ' XResBer and DeltaX are already kept within the screen where they are declared.
-        If XResBer > XRes Then
-            XResBer = XRes
-        End If
-        If DeltaX < 0 Then DeltaX = 0
         btnExit.Width = CInt(XResBer / 10.24)
         btnExit.Height = CInt(YRes / 15.36)
         btnExit.Location = New Point(CInt(XResBer - 2.5 * btnExit.Width + DeltaX), CInt(YRes / 18))

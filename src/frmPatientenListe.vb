@@ -16,18 +16,14 @@ Public Class frmPatientenListe
 
     Private Sub frmPatientenListe_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' The grid gets its columns from this load, so hiding columns must come after it. The
-        ' columns id, id_ausbildung and id_diagnose must exist here and in btnOK_Click.
+        ' loadPatLst makes the grid's columns and hides id, id_ausbildung and id_diagnose, which
+        ' btnOK_Click reads.
         sd.Open()
         sd.loadPatLst(dtgrdvwPatLst)
         sd.close()
 
         dtgrdvwPatLst.ReadOnly = True
         dtgrdvwPatLst.AllowUserToAddRows = False
-
-        dtgrdvwPatLst.Columns("id").Visible = False
-        dtgrdvwPatLst.Columns("id_ausbildung").Visible = False
-        dtgrdvwPatLst.Columns("id_diagnose").Visible = False
 
 
         ' Only the exact value "j" enables the button. Any other value, including an empty one,
